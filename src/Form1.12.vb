@@ -410,6 +410,55 @@ Partial Public Class Form1
 
     End Sub
 
+    ''' <summary>
+    ''' Reads a version reply, "Ver: " then the model, a space and the firmware. Sets PrinterModel,
+    ''' the model and firmware boxes, PrinterType (the model's first letter) and, from the model's
+    ''' Printers row, PrinterCode, modemcheckvalue and ProtectedMods. PrinterCode is "" when the
+    ''' reply cannot be read and "Unknown" when the model is not in the database. With FromFile
+    ''' the text comes from a configuration file: one that cannot be used sets InvalidFile and
+    ''' changes nothing.
+    ''' </summary>
+    Private Sub ParseVersionString(ByVal VersionResponse As String, ByVal FromFile As Boolean)
+        Dim verstart As Integer
+        Dim verfields() As String
+        Dim k As Short
+        Dim model As String = ""
+        Dim code As String = ""
+
+        verstart = InStr(VersionResponse, "Ver:")
+        If verstart > 0 Then
+            ' Only the rest of the line counts; the first word is the model, the rest the firmware.
+            verfields = Mid(VersionResponse, verstart + 4).Split(New Char() {ChrW(13), ChrW(10)})(0).Trim().Split(New Char() {" "c}, 2)
+            model = verfields(0)
+        End If
+        If model <> "" Then
+            code = "Unknown"
+            For k = 0 To printer_count - 1
+                If StrComp(PrinterData(k).Model, model) = 0 Then
+                    code = PrinterData(k).CodeBase
+                    modemcheckvalue = PrinterData(k).modemvalue
+                    ProtectedMods = PrinterData(k).ProtectedMods
+                End If
+            Next
+        End If
+
+        If FromFile Then
+            InvalidFile = (code = "" Or code = "Unknown")
+            If InvalidFile Then
+                MsgBox("This is not a configuration file for a known printer.", MsgBoxStyle.Critical, SOLDANEXMsgBoxTitle)
+                Exit Sub
+            End If
+        End If
+
+        PrinterCode = code
+        If model <> "" Then
+            PrinterModel = model
+            PrinterType = Mid(model, 1, 1)
+            TextBox2.Text = model
+            If verfields.Length > 1 Then TextBox3.Text = verfields(1).Trim() Else TextBox3.Text = ""
+        End If
+    End Sub
+
     Private Sub ParseConfigRegExp(ByVal ConfigResponse As String)
 
         Dim drCount%, ConfigCount%, pCount%, foundprintkey%, halarray%

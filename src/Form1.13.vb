@@ -9,6 +9,50 @@ Partial Public Class Form1
 
 #Region " ReadDatabase "
     ''' <summary>
+    ''' Loads the Printers table, one row per model, into PrinterData and sets printer_count.
+    ''' </summary>
+    Private Sub Read_Printer_Database()
+        Dim printercmd As OleDbCommand
+        Dim commandReaderP As OleDbDataReader
+        Dim myConnection As New OleDbConnection()
+        myConnection.ConnectionString = ConfiguratorString
+
+        Try
+            myConnection.Open()
+            printercmd = New OleDbCommand("Select * from Printers", myConnection)
+            commandReaderP = printercmd.ExecuteReader(CommandBehavior.CloseConnection)
+            printer_count = 0
+            While commandReaderP.Read
+                PrinterData(printer_count).Model = commandReaderP("Model")
+                PrinterData(printer_count).headwidth = commandReaderP("headwidth")
+                PrinterData(printer_count).optioncontrol = commandReaderP("optioncontrol")
+                PrinterData(printer_count).printspeedhigh = commandReaderP("printspeedhigh")
+                PrinterData(printer_count).slewspeedhigh = commandReaderP("slewspeedhigh")
+                PrinterData(printer_count).feedspeedhigh = commandReaderP("feedspeedhigh")
+                PrinterData(printer_count).backspeedhigh = commandReaderP("backspeedhigh")
+                PrinterData(printer_count).RowAdjMin = commandReaderP("RowAdjMin")
+                PrinterData(printer_count).RowAdjMax = commandReaderP("RowAdjMax")
+                PrinterData(printer_count).ColumnDPIMin = commandReaderP("ColumnDPIMin")
+                PrinterData(printer_count).ColumnDPIMax = commandReaderP("ColumnDPIMax")
+                PrinterData(printer_count).RowDPIMin = commandReaderP("RowDPIMin")
+                PrinterData(printer_count).RowDPIMax = commandReaderP("RowDPIMax")
+                PrinterData(printer_count).CodeBase = commandReaderP("CodeBase")
+                PrinterData(printer_count).modemvalue = commandReaderP("modemvalue")
+                PrinterData(printer_count).AllFileTypes = commandReaderP("AllFileTypes")
+                PrinterData(printer_count).ManualCal = commandReaderP("ManualCal")
+                PrinterData(printer_count).QuickCal = commandReaderP("QuickCal")
+                PrinterData(printer_count).ProtectedMods = commandReaderP("ProtectedMods")
+                printer_count = printer_count + 1
+            End While
+            commandReaderP.Close()
+            myConnection.Close()
+        Catch myException As Exception
+            MsgBox(myException.Message & " " & myException.ToString)
+        End Try
+
+    End Sub
+
+    ''' <summary>
     ''' This method loads the Mnemonics, Selections and Ranges tables for the current printer into
     ''' the form's arrays. Each table name is given PrinterCode as a suffix, so every printer family
     ''' reads its own set of tables.

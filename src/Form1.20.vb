@@ -434,7 +434,7 @@ Partial Public Class Form1
         ' GetSerialPortIndex leaves SerialPortIndex at -1 otherwise.
         If SerialPortIndex <> -1 Then
             'update the baud rate in the list of serial, already checked and connected, ports
-            SerialPortsList.Item(SerialPortIndex).PortBaudRate = ComPortBaud
+            SerialPortsList(SerialPortIndex).PortBaudRate = ComPortBaud
         End If
     End Sub
 

@@ -1,6 +1,5 @@
 Imports Microsoft.VisualBasic.Compatibility
 Imports System.Text
-Imports Interop.Scripting
 
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form

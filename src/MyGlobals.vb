@@ -512,9 +512,19 @@ Module MyGlobals
     Public m_PrinterPort As Short = 0
 
     Public DMXMsgBoxTitle As String = "Printer Configuration Utility"
+    ''' <summary>
+    ''' The same message box title under the name most of the code uses.
+    ''' </summary>
+    Public ReadOnly Property SOLDANEXMsgBoxTitle() As String
+        Get
+            Return DMXMsgBoxTitle
+        End Get
+    End Property
     Public STX As String = Chr(2)
     Public SOH As String = Chr(1)
     Public DMXCR As String = Chr(13)
+    Public CR As String = Chr(13)
+    Public ESC As String = Chr(27)
     Public CNTBY As String = "^"
 
     Public progress As progress = New progress()
