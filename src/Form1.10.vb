@@ -108,7 +108,7 @@ Partial Public Class Form1
 			Next
 		Next
 		CheckPorts()
-		If HWPortcount > 0 Then
+		If PrinterListview.Items.Count > 0 Then
 			PrinterListview.Items.Item(0).Selected = True
 			SelectedPrinterPort = PrinterListview.Items.Item(0).Text & ", Port"
 			If PrinterListview.Items.Item(0).SubItems.Count < 2 Then
