@@ -441,6 +441,9 @@ Partial Public Class Form1
     Private Sub HostSerialPortDataBits_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) _
                                                             Handles HostSerialPortDataBits.SelectedIndexChanged
         ComPortDataBits = HostSerialPortDataBits.Text
+        ' Stored against the port as the baud rate is, so the port's row and the saved settings keep it.
+        GetSerialPortIndex()
+        If SerialPortIndex <> -1 Then SerialPortsList(SerialPortIndex).PortWordLength = ComPortDataBits
     End Sub
 
     Private Sub PtrReset_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _

@@ -41,6 +41,8 @@ Partial Public Class Form1
 			M = 0
 			Do
 				ActualPort = HWPorts(M).HWPort
+				' Free again unless a printer or the probe below finds it in use (also with no printers).
+				HWPorts(M).InUse = False
 				For K = 0 To PrinterPorts.GetLength(0) - 1
 					' Only the first four characters of the driver's port are compared, so "LPT1:"
 					' matches "LPT1".
