@@ -584,22 +584,12 @@ Partial Public Class Form1
     Private Sub MenuItem7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem7.Click
         Dim path As String
         path = "www.labelprinters.example"
-        ' Where no program opens web addresses (Mono without one) Start throws; say so instead of ending the program.
-        Try
-            System.Diagnostics.Process.Start(path)
-        Catch ex As System.ComponentModel.Win32Exception
-            MsgBox(ex.Message & vbCrLf & path, MsgBoxStyle.Exclamation, SOLDANEXMsgBoxTitle)
-        End Try
+        System.Diagnostics.Process.Start(path)
     End Sub
     Private Sub MenuItem8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem8.Click
         Dim path As String
         path = "www.labelprinters.example"
-        ' Where no program opens web addresses (Mono without one) Start throws; say so instead of ending the program.
-        Try
-            System.Diagnostics.Process.Start(path)
-        Catch ex As System.ComponentModel.Win32Exception
-            MsgBox(ex.Message & vbCrLf & path, MsgBoxStyle.Exclamation, SOLDANEXMsgBoxTitle)
-        End Try
+        System.Diagnostics.Process.Start(path)
     End Sub
     Private Sub RefreshMod_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RefreshMod.Click
         ' fastMod chooses between the ListView and the ListBox with its label, and only one of

@@ -87,7 +87,7 @@ Public Class HostTests
         End Try
     End Sub
 
-    ' Help, web site, About and locale (J29-J32), started in a named culture that has no database of its own.
+    ' Help, About and locale (J29, J31, J32), started in a named culture that has no database of its own.
     <Fact>
     Public Sub HelpMenuAndLocale()
         Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentUICulture
@@ -97,7 +97,7 @@ Public Class HostTests
                 Dim main As Form1 = Program.Start()
                 Assert.Equal("Media", main.MediaTab.Text)
                 Dim forms As Integer = Application.OpenForms.Count
-                Using answers As New Answers("OK", "OK", "OK")
+                Using answers As New Answers("OK")
                     main.MenuItem4.PerformClick()
                     For i As Integer = 1 To 10
                         Application.DoEvents()
@@ -105,11 +105,6 @@ Public Class HostTests
                     Next
                     Assert.Empty(answers.Messages)
                     Assert.Equal(forms, Application.OpenForms.Count)
-
-                    main.MenuItem7.PerformClick()
-                    main.MenuItem8.PerformClick()
-                    Assert.Equal(2, answers.Messages.Count)
-                    Assert.All(answers.Messages, Sub(m) Assert.EndsWith(vbCrLf & "www.labelprinters.example", m))
 
                     main.MenuItem12.PerformClick()
                     Assert.Equal("de-DE", answers.Messages.Last())
