@@ -123,6 +123,7 @@ Partial Public Class Form1
         ' earlier report window.
         RangeArray = Me.OwnedForms
         Dim query_string As String = STX & "KcQQP" & ";" & DMXCR ' query printhead selftest
+        ReadError = False
         If SelectedPrinterDriver <> "" Then
             Try
                 PtrResponseString = ""
@@ -202,8 +203,6 @@ Partial Public Class Form1
                 End Try
             End If
         End If 'end hardware ports
-        ' Nothing in this method clears ReadError, so a True left over from an earlier call also
-        ' keeps the report form from opening.
         If Not (ReadError) Then
             Dim RangeInUse As Short = RangeArray.Length
             If RangeInUse > 0 Then Me.OwnedForms(0).Close()

@@ -4,7 +4,7 @@ Imports System.Runtime.InteropServices
 ''' <summary>
 ''' Form that shows the printhead data read from the printer. A reply lands in PtrResponseString and
 ''' is kept whole in PHInfo, which Save writes out unchanged. ReadError is shared by every read
-''' path, and once set, later reads skip parsing until it is cleared.
+''' path; a query clears it before it starts, and a failure sets it so that read is not parsed.
 ''' </summary>
 Public Class printhead
 
@@ -137,6 +137,7 @@ Public Class printhead
         Dim Query_Command As String
 
         Query_Command = STX & "KcQQp*;" & DMXCR
+        ReadError = False
 
         ' A non-empty SelectedPrinterDriver takes priority. The port name is only looked at when
         ' no driver is selected.
@@ -203,8 +204,7 @@ Public Class printhead
             End If
         End If
 
-        ' ReadError stays True after a failure, and in this class only DotCheck_Click clears it.
-        ' While it is set, this block is skipped and the labels keep their old values.
+        ' ReadError is set when this query failed; the labels then keep their old values.
         If Not ReadError Then
             'Print out the read data here.
             PHInfo = PtrResponseString
