@@ -63,7 +63,7 @@ Partial Class wizard1
         Me.Label2.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Label2.Location = New System.Drawing.Point(8, 120)
         Me.Label2.Name = "Label2"
-        Me.Label2.Size = New System.Drawing.Size(280, 16)
+        Me.Label2.Size = New System.Drawing.Size(280, 24)
         Me.Label2.TabIndex = 2
         Me.Label2.Text = "Printer Key:"
         Me.Label2.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
