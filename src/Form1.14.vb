@@ -714,6 +714,13 @@ Partial Public Class Form1
                                 Case 2
                                     varval = CDec(y) / 100
                             End Select
+                            'Modified for supporting unit of measures for print speed, feed speed, back speed, & slew speed defect#5910
+                            ' In metric a speed reading (tenths of in/sec) becomes mm/sec before it is held against the
+                            ' mm/sec limits.
+                            If (pna(counter).Name = "pS" Or pna(counter).Name = "FS" Or pna(counter).Name = "SS" _
+                                    Or pna(counter).Name = "BS") And UnitsOfMeasure = "Metric" Then
+                                varval = CDec(Math.Round(CDec(varval / 10) * 25.4))
+                            End If
                             ' Print clamps at both ends. NumericUpDown.Value throws when given a
                             ' value outside Minimum..Maximum, and that exception would end the
                             ' whole build in the Catch.
@@ -722,21 +729,7 @@ Partial Public Class Form1
                             ElseIf (varval < pna(counter).Minimum) Then
                                 pna(counter).Value = pna(counter).Minimum
                             Else
-                                'Modified for supporting unit of measures for print speed, feed speed, back speed, & slew speed defect#5910
-
-                                If pna(counter).Name = "pS" Or pna(counter).Name = "FS" Or pna(counter).Name = "SS" _
-                                        Or pna(counter).Name = "BS" Then
-
-                                    If UnitsOfMeasure = "Imperial" Then
-                                        pna(counter).Value = varval
-                                    ElseIf UnitsOfMeasure = "Metric" Then
-                                        pna(counter).Value = CDec(Math.Round(CDec(varval / 10) * 25.4))
-                                    End If
-
-                                Else
-                                    pna(counter).Value = varval
-                                End If
-
+                                pna(counter).Value = varval
                             End If
 
                             prt = prt + 1
