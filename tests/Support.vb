@@ -45,7 +45,7 @@ Public Class StandIn
 End Class
 
 ''' <summary>
-''' Answers the modal windows a job opens (message boxes, input boxes, file dialogs, the program's
+''' Answers the modal windows a job opens, the latest first (message boxes, input boxes, file dialogs, the program's
 ''' own dialogs) with the given replies in order, and keeps what each message box said.
 ''' A reply is a button's caption, the text to type into an input box, or a file dialog's path.
 ''' </summary>
@@ -62,7 +62,7 @@ Public Class Answers
     End Sub
 
     Private Sub ticker_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles ticker.Tick
-        For Each dialog As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+        For Each dialog As Form In Application.OpenForms.Cast(Of Form)().Reverse().ToArray()
             If Not dialog.Modal Then Continue For
             Dim reply As String = If(replies.Count > 0, replies.Dequeue(), "OK")
             Dim text As FieldInfo = dialog.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
