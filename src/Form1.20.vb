@@ -328,7 +328,9 @@ Partial Public Class Form1
         SendingPosition = 0
         BytesLeft = SendFilesize
         account = CInt(SendFilesize / length)
-        SendFilePic.ProgressBar1.Maximum = account
+        ' The progress form belongs to the UI thread: it is updated and hidden there (on Mono,
+        ' touching it from this thread races its painting and hangs Hide).
+        SendFilePic.Invoke(New MethodInvoker(Sub() SendFilePic.ProgressBar1.Maximum = account))
 
         ReDim Send(length - 1)
         ' The whole file is read into memory before sending starts.
@@ -344,7 +346,7 @@ Partial Public Class Form1
                     Send(FileIndex) = FileByte(SendingPosition + FileIndex)
                 Next
                 SerialSendBytes(Send, length)
-                SendFilePic.ProgressBar1.PerformStep()
+                SendFilePic.Invoke(New MethodInvoker(AddressOf SendFilePic.ProgressBar1.PerformStep))
             Else
                 ReDim Send(BytesLeft - 1)
                 For FileIndex = 0 To BytesLeft - 1
@@ -352,7 +354,7 @@ Partial Public Class Form1
                 Next
 
                 SerialSendBytes(Send, BytesLeft - 1)
-                SendFilePic.ProgressBar1.PerformStep()
+                SendFilePic.Invoke(New MethodInvoker(AddressOf SendFilePic.ProgressBar1.PerformStep))
 
             End If
 
@@ -361,7 +363,7 @@ Partial Public Class Form1
             SendingPosition = SendingPosition + length
             BytesLeft = BytesLeft - length
         Loop
-        SendFilePic.Hide()
+        SendFilePic.Invoke(New MethodInvoker(AddressOf SendFilePic.Hide))
 
     End Sub
 
