@@ -365,6 +365,7 @@ Module PrinterStandIn
 
     ' A line of a label format (<STX>L … E): E prints it, s<module><name> stores it, e<name> restores a saved configuration.
     Sub LabelLine(ByVal line As String)
+        Log("L " & line)
         If line = "E" Then
             Md = Mode.Top
             If LabelLines.Count > 0 Then Printed()
