@@ -91,7 +91,7 @@ Public Class fontload
         Dim more_to_parse As Boolean
         Dim name, pattern As String
         Dim first_location, filel As Short
-        pattern = "\"
+        pattern = Path.DirectorySeparatorChar
         more_to_parse = False
         While more_to_parse = False
             filel = Len(storename)
@@ -326,7 +326,7 @@ Public Class fontload
             SerialSendBytes(ProtectModule, 6)
         End If
         Me.SendFont.ProgressBar1.Value = 0
-        Me.SendFont.Hide()
+        Me.SendFont.BeginInvoke(New MethodInvoker(AddressOf Me.SendFont.Hide))
         send_cancelled = False
     End Sub
 

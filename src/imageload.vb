@@ -55,7 +55,7 @@ Public Class imageload
         Dim LeftPeriod, Limit As Int16
         Dim done As Boolean
         Dim SearchChar As String
-        SearchChar = "\"
+        SearchChar = System.IO.Path.DirectorySeparatorChar
         done = False
         'Moves all to the right
         While Not (done)
@@ -230,7 +230,7 @@ Public Class imageload
             SerialSendBytes(ProtectModule, 6)
         End If
         SendImage.ProgressBar1.Value = 0
-        SendImage.Hide()
+        SendImage.BeginInvoke(New MethodInvoker(AddressOf SendImage.Hide))
         ' Cleared here so the next send does not stop at once.
         send_cancelled = False
     End Sub
