@@ -174,7 +174,7 @@ Partial Public Class Form1
             If (instance(l).File_Type = "F") Then
                 If (Mid(instance(l).File_Name, 1, 1) = "S") Then
                     If Mid(instance(l).File_Name, 2, 1) <> "Z" Then
-                        mofontid = CInt(Mid(instance(l).File_Name, 2, 2))
+                        mofontid = Val(Mid(instance(l).File_Name, 2, 2))
                         ' This compares the first digit of the parsed number, so "45" resets to
                         ' "50" but "07", parsed as 7, does not.
                         If (Mid(CStr(mofontid), 1, 1) < "5") Then
