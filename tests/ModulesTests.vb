@@ -152,11 +152,13 @@ Public Class ModulesTests
             loader.Dispose()
             main.Dispose()
         End Using
+        Directory.Delete(folder, True)
     End Sub
 
     <Fact>
     Public Sub SendImageClearsAModuleStoresAndTestPrintsABitmap()
-        Dim bmp As String = Path.Combine(TempFolder(), "Badge.bmp")
+        Dim folder As String = TempFolder()
+        Dim bmp As String = Path.Combine(folder, "Badge.bmp")
         File.WriteAllBytes(bmp, Enumerable.Range(0, 300).Select(Function(i) CByte(i Mod 7)).ToArray())
         Using printer As New StandIn()
             Dim main As Form1 = ReadConfiguration()
@@ -185,6 +187,7 @@ Public Class ModulesTests
             loader.Dispose()
             main.Dispose()
         End Using
+        Directory.Delete(folder, True)
     End Sub
 
     ' ParseModuleData's rules, fed the replies a printer may give.
