@@ -125,6 +125,7 @@ Public Class ModulesTests
             Using answers As New Answers("Yes", ttf, sfp, "AB")
                 loader.ClearModule.PerformClick()
                 loader.ModuleIdent.Text = "D"
+                loader.OpenFileDialog1.InitialDirectory = folder
                 loader.OpenFont.PerformClick()
                 Assert.Equal("Serif9", loader.FontName.Text)
                 Assert.Equal("50", loader.FontID.Text)
@@ -152,7 +153,6 @@ Public Class ModulesTests
             loader.Dispose()
             main.Dispose()
         End Using
-        Directory.Delete(folder, True)
     End Sub
 
     <Fact>
@@ -169,6 +169,7 @@ Public Class ModulesTests
                 loader.ModuleIdent.Text = "B"
                 loader.ClearModule.PerformClick()
                 loader.ModuleIdent.Text = "A"
+                loader.OpenFileDialog1.InitialDirectory = folder
                 loader.OpenImage.PerformClick()
                 Assert.Equal("Badge", loader.ImageName.Text)
                 loader.StoreImage.PerformClick()
@@ -187,7 +188,6 @@ Public Class ModulesTests
             loader.Dispose()
             main.Dispose()
         End Using
-        Directory.Delete(folder, True)
     End Sub
 
     ' ParseModuleData's rules, fed the replies a printer may give.
@@ -282,10 +282,10 @@ Public Class ModulesTests
         Threading.Thread.Sleep(300)
     End Sub
 
+    ' The test files' folder; the tests open the file dialogs in it: Mono's dialog otherwise opens in the folder any dialog
+    ' used last (~/.mono/mwf_config), and when that folder and ~/Desktop are gone it first shows a message box over itself.
     Private Shared Function TempFolder() As String
-        Dim folder As String = Path.Combine(Path.GetTempPath(), "configdb.modules." & Path.GetRandomFileName())
-        Directory.CreateDirectory(folder)
-        Return folder
+        Return Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "configdb.modules")).FullName
     End Function
 
 End Class
