@@ -62,7 +62,7 @@ Public Class imageload
             Limit = Len(storename)
             LeftPeriod = InStr(storename, SearchChar)
             If LeftPeriod Then
-                ' Drops everything up to and including the first backslash, repeating until none
+                ' Drops everything up to and including the first path separator, repeating until none
                 ' is left.
                 storename = Microsoft.VisualBasic.Right(storename, Limit - LeftPeriod)
             Else
