@@ -55,14 +55,14 @@ Public Class imageload
         Dim LeftPeriod, Limit As Int16
         Dim done As Boolean
         Dim SearchChar As String
-        SearchChar = "\"
+        SearchChar = System.IO.Path.DirectorySeparatorChar
         done = False
         'Moves all to the right
         While Not (done)
             Limit = Len(storename)
             LeftPeriod = InStr(storename, SearchChar)
             If LeftPeriod Then
-                ' Drops everything up to and including the first backslash, repeating until none
+                ' Drops everything up to and including the first path separator, repeating until none
                 ' is left.
                 storename = Microsoft.VisualBasic.Right(storename, Limit - LeftPeriod)
             Else
@@ -230,7 +230,7 @@ Public Class imageload
             SerialSendBytes(ProtectModule, 6)
         End If
         SendImage.ProgressBar1.Value = 0
-        SendImage.Hide()
+        SendImage.BeginInvoke(New MethodInvoker(AddressOf SendImage.Hide))
         ' Cleared here so the next send does not stop at once.
         send_cancelled = False
     End Sub
