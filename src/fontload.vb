@@ -299,7 +299,8 @@ Public Class fontload
         Dim filelength As Integer = CInt(FileLen(Me.FontFileName))
         fsize = filelength
         Dim numiterations As Integer = CInt(filelength / numstartbytes)
-        Me.SendFont.ProgressBar1.Maximum = numiterations
+        ' The progress form is updated and hidden on its own thread (Mono's painting is not thread-safe).
+        Me.SendFont.BeginInvoke(New MethodInvoker(Sub() Me.SendFont.ProgressBar1.Maximum = numiterations))
         ReDim buffer(numstartbytes - 1)
         wholefile = r.ReadBytes(filelength)
         r.Close()
@@ -310,14 +311,14 @@ Public Class fontload
                     buffer(count) = wholefile(numbytes + count)
                 Next count
                 SerialSendBytes(buffer, numstartbytes)
-                Me.SendFont.ProgressBar1.PerformStep()
+                Me.SendFont.BeginInvoke(New MethodInvoker(AddressOf Me.SendFont.ProgressBar1.PerformStep))
             Else
                 ReDim buffer(fsize - 1)
                 For count As Int32 = 0 To (fsize - 1)
                     buffer(count) = wholefile(numbytes + count)
                 Next count
                 SerialSendBytes(buffer, fsize - 1)
-                Me.SendFont.ProgressBar1.PerformStep()
+                Me.SendFont.BeginInvoke(New MethodInvoker(AddressOf Me.SendFont.ProgressBar1.PerformStep))
             End If
             numbytes = numbytes + numstartbytes
             fsize = fsize - numstartbytes
@@ -325,7 +326,7 @@ Public Class fontload
         If ProtectModule(0) <> 0 Then
             SerialSendBytes(ProtectModule, 6)
         End If
-        Me.SendFont.ProgressBar1.Value = 0
+        Me.SendFont.BeginInvoke(New MethodInvoker(Sub() Me.SendFont.ProgressBar1.Value = 0))
         Me.SendFont.BeginInvoke(New MethodInvoker(AddressOf Me.SendFont.Hide))
         send_cancelled = False
     End Sub

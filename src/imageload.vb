@@ -199,7 +199,8 @@ Public Class imageload
         ' This sets the number of progress steps. CInt rounds, so 1000 bytes gives 62.5, which
         ' becomes 62, although 63 chunks are sent.
         J = CInt(LG / readbytes)
-        SendImage.ProgressBar1.Maximum = J
+        ' The progress form is updated and hidden on its own thread (Mono's painting is not thread-safe).
+        SendImage.BeginInvoke(New MethodInvoker(Sub() SendImage.ProgressBar1.Maximum = J))
 
         ReDim ByteArray(readbytes - 1)
         fillarray = r.ReadBytes(LG)
@@ -213,14 +214,14 @@ Public Class imageload
                     ByteArray(i) = fillarray(len1 + i)
                 Next
                 SerialSendBytes(ByteArray, readbytes)
-                SendImage.ProgressBar1.PerformStep()
+                SendImage.BeginInvoke(New MethodInvoker(AddressOf SendImage.ProgressBar1.PerformStep))
             Else
                 ReDim ByteArray(filesize - 1)
                 For i = 0 To filesize - 1
                     ByteArray(i) = fillarray(len1 + i)
                 Next
                 SerialSendBytes(ByteArray, filesize - 1)
-                SendImage.ProgressBar1.PerformStep()
+                SendImage.BeginInvoke(New MethodInvoker(AddressOf SendImage.ProgressBar1.PerformStep))
             End If
             len1 = len1 + readbytes
             filesize = filesize - readbytes
@@ -229,7 +230,7 @@ Public Class imageload
         If ProtectModule(0) <> 0 Then
             SerialSendBytes(ProtectModule, 6)
         End If
-        SendImage.ProgressBar1.Value = 0
+        SendImage.BeginInvoke(New MethodInvoker(Sub() SendImage.ProgressBar1.Value = 0))
         SendImage.BeginInvoke(New MethodInvoker(AddressOf SendImage.Hide))
         ' Cleared here so the next send does not stop at once.
         send_cancelled = False
