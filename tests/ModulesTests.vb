@@ -110,8 +110,8 @@ Public Class ModulesTests
     <Fact>
     Public Sub SendFontClearsAModuleStoresAndTestPrintsATrueTypeAndASoftFont()
         Dim folder As String = TempFolder()
-        Dim ttf As String = Path.Combine(folder, "Serif9.ttf")
-        Dim sfp As String = Path.Combine(folder, "Mono12.sfp")
+        Dim ttf As String = Path.Combine(folder, "files", "Serif9.ttf")
+        Dim sfp As String = Path.Combine(folder, "files", "Mono12.sfp")
         File.WriteAllBytes(ttf, Enumerable.Range(0, 1000).Select(Function(i) CByte(i Mod 251)).ToArray())
         File.WriteAllBytes(sfp, Enumerable.Range(0, 333).Select(Function(i) CByte(32 + i Mod 90)).ToArray())
         ' The next font IDs as a new process has them (a listing would set them).
@@ -158,7 +158,7 @@ Public Class ModulesTests
     <Fact>
     Public Sub SendImageClearsAModuleStoresAndTestPrintsABitmap()
         Dim folder As String = TempFolder()
-        Dim bmp As String = Path.Combine(folder, "Badge.bmp")
+        Dim bmp As String = Path.Combine(folder, "files", "Badge.bmp")
         File.WriteAllBytes(bmp, Enumerable.Range(0, 300).Select(Function(i) CByte(i Mod 7)).ToArray())
         Using printer As New StandIn()
             Dim main As Form1 = ReadConfiguration()
@@ -282,10 +282,12 @@ Public Class ModulesTests
         Threading.Thread.Sleep(300)
     End Sub
 
-    ' The test files' folder; the tests open the file dialogs in it: Mono's dialog otherwise opens in the folder any dialog
-    ' used last (~/.mono/mwf_config), and when that folder and ~/Desktop are gone it first shows a message box over itself.
+    ' The folder the tests open the file dialogs in: Mono's dialog otherwise opens in the folder any dialog used last
+    ' (~/.mono/mwf_config), and when that folder and ~/Desktop are gone it first shows a message box over itself.
+    ' The files lie in its subfolder "files": the dialog can deadlock when it closes while it makes thumbnails of the
+    ' pictures in the folder it shows.
     Private Shared Function TempFolder() As String
-        Return Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "configdb.modules")).FullName
+        Return Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "configdb.modules", "files")).Parent.FullName
     End Function
 
 End Class
