@@ -501,7 +501,7 @@ Partial Public Class Form1
         ' is why later tokens are read from their second or third character on.
         Tokens = configurestring.Split(CChar(vbCr))
         ' A file of fewer than three lines reads as empty lines, so ParseVersionString refuses it.
-        If Tokens.Length < 3 Then ReDim Preserve Tokens(2)
+        If Tokens.Length < 3 Then Tokens = New String() {"", "", ""}
 
         ' The query list is reset to 201 empty slots before the file's queries are parsed into it.
         ReDim QueryStrings(200)

@@ -204,7 +204,7 @@ Public Class ConfigurationTests
 
     <Fact>
     Public Sub ForeignFileUnknownModelAndStoppedPrinterAreReported()
-        Dim notes As String = TempFile("notes.cfg"), oneline As String = TempFile("oneline.cfg")
+        Dim notes As String = TempFile("notes.cfg"), oneline As String = TempFile("oneline.cfg"), modelonly As String = TempFile("modelonly.cfg")
         Dim main As Form1, designed As Integer
         Using printer As New StandIn()
             main = Program.Start()
@@ -213,7 +213,8 @@ Public Class ConfigurationTests
             ' A file that is not a configuration file is refused and the tabs stay as they are.
             File.WriteAllText(notes, "shopping list" & vbCrLf & "milk" & vbCrLf)
             File.WriteAllText(oneline, "hello")
-            For Each name As String In New String() {notes, oneline}
+            File.WriteAllText(modelonly, "N4208" & vbCrLf)
+            For Each name As String In New String() {notes, oneline, modelonly}
                 Dim messages As List(Of String) = OpenFile(main, name)
                 Assert.Equal(New String() {"This is not a configuration file for a known printer."}, messages.ToArray())
                 Assert.True(MyGlobals.InvalidFile)
@@ -247,6 +248,7 @@ Public Class ConfigurationTests
         End Using
         File.Delete(notes)
         File.Delete(oneline)
+        File.Delete(modelonly)
     End Sub
 
     <Fact>

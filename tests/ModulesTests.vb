@@ -8,7 +8,7 @@ Imports ConfigDB
 ' A: L LABEL1, G LOGO, S50 (scalable font), 100 (bitmap font); B: L SHIPPING; J: C SETUP1, M NOTES.
 Public Class ModulesTests
 
-    Private Shared ReadOnly StartRows As String() = {" A     L   LABEL1", " B     L   SHIPPING", " A     G   LOGO", " A     F   S50",
+    Private Shared ReadOnly StartRows As String() = {" A     L   LABEL1", " B     L   SHIPPING", " A     G   LOGO", " A     F   S50 ARIAL",
                                                     " A     F   100", " J     C   SETUP1", " J     M   NOTES"}
 
     <Fact>
@@ -25,7 +25,7 @@ Public Class ModulesTests
             Assert.Equal({"WL", "WG", "WsF", "WC", "WM"}, queries)
 
             Using answers As New Answers("AB")
-                For Each row As String In {" A     L   LABEL1", " A     G   LOGO", " A     F   S50", " A     F   100", " J     C   SETUP1"}
+                For Each row As String In {" A     L   LABEL1", " A     G   LOGO", " A     F   S50 ARIAL", " A     F   100", " J     C   SETUP1"}
                     main.ListBox1.SelectedItem = row
                     Assert.True(main.PrintLabel.Enabled)
                     main.PrintLabel.PerformClick()
@@ -37,7 +37,7 @@ Public Class ModulesTests
             Dim printed As String = String.Join("|", printer.Lines().Where(Function(l) l.StartsWith("L ")))
             Assert.Equal("L |L rLABEL1|L E|" &
                          "L |L D11|L 191100400100025LOGO|L 1Y1100000350025LOGO|L E|" &
-                         "L |L D11|L ySPM|L 1911S5000250025P016P016Test Print |L E|" &
+                         "L |L D11|L ySPM|L 1911S5000250025P016P016Test Print ARIAL|L E|" &
                          "L |L D11|L 112200000250025Test Print Font ID 100|L |L 191110000500025AB|L |L 491110000500025AB|L E|" &
                          "L |L eSETUP1|L E", printed)
             main.Dispose()
@@ -148,7 +148,7 @@ Public Class ModulesTests
             Assert.Contains("L 1911S5000250025P016P016Test Print Serif9", log)
             Assert.Contains("L 491110100500025AB", log)
             main.RefreshMod.PerformClick()
-            Assert.Equal({" B     L   SHIPPING", " D     F   S50", " D     F   101", " J     C   SETUP1", " J     M   NOTES"}, Rows(main))
+            Assert.Equal({" B     L   SHIPPING", " D     F   S50 Serif9", " D     F   101", " J     C   SETUP1", " J     M   NOTES"}, Rows(main))
             Assert.Equal({"Module A = 1048576", "Module B = 524260", "Module D = " & (262144 - 1000 - 333), "Module J = 130551"}, FreeSpace(main))
             loader.Dispose()
             main.Dispose()
@@ -183,7 +183,7 @@ Public Class ModulesTests
             Assert.Contains("stored: module A G Badge 300 bytes", log)
             Assert.Contains("L 191100400100025Badge", log)
             main.RefreshMod.PerformClick()
-            Assert.Equal({" A     L   LABEL1", " A     G   LOGO", " A     G   Badge", " A     F   S50", " A     F   100", " J     C   SETUP1", " J     M   NOTES"}, Rows(main))
+            Assert.Equal({" A     L   LABEL1", " A     G   LOGO", " A     G   Badge", " A     F   S50 ARIAL", " A     F   100", " J     C   SETUP1", " J     M   NOTES"}, Rows(main))
             Assert.Equal({"Module A = " & (1001432 - 300), "Module B = 524288", "Module D = 262144", "Module J = 130551"}, FreeSpace(main))
             loader.Dispose()
             main.Dispose()

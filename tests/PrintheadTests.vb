@@ -41,29 +41,29 @@ Public Class PrintheadTests
             AltShiftD(main, 130, 52)
             Dim form As printhead = main.OwnedForms.OfType(Of printhead)().Single()
             form.PHRefresh.PerformClick()
-            Assert.Equal("N4208-05-00123", form.lblRN.Text)
+            Assert.Equal("N4208-05-00123", form.lblPS.Text)
             Assert.Equal("5A3C9E01D27F4B68", form.lblIK.Text)
-            Assert.Equal("0", form.lblAD.Text)
+            Assert.Equal("12000", form.lblLI.Text)
             Assert.Equal("Refresh", form.PHRefresh.Text)
             form.DotCheck.PerformClick()
-            Assert.Equal("1", form.lblAD.Text)
+            Assert.Equal("18500", form.lblLI.Text)
             Assert.Contains("KHP;", printer.Lines())
             Using answers As New Answers(file)
                 form.Button2.PerformClick()
             End Using
             Dim saved As String = IO.File.ReadAllText(file)
-            Assert.StartsWith("RNN4208-05-00123;MNN4208;", saved)
-            Assert.Contains(";AD1;HSH203-11-04471;", saved)
+            Assert.StartsWith("RN3;MNN4208;TIH203-11-04471;PSN4208-05-00123;", saved)
+            Assert.Contains(";LI18500;", saved)
         End Using
         ' The printer is gone: a new form opens the saved file.
         AltShiftD(main, 130, 52)
         Dim reopened As printhead = main.OwnedForms.OfType(Of printhead)().Single()
-        Assert.Equal("", reopened.lblAD.Text)
+        Assert.Equal("", reopened.lblLI.Text)
         Using answers As New Answers(file)
             reopened.Button3.PerformClick()
         End Using
-        Assert.Equal("1", reopened.lblAD.Text)
-        Assert.Equal("H203-11-04471", reopened.lblHS.Text)
+        Assert.Equal("18500", reopened.lblLI.Text)
+        Assert.Equal("H203-11-04471", reopened.lblTI.Text)
         main.Dispose()
         IO.File.Delete(file)
     End Sub
@@ -114,7 +114,7 @@ Public Class PrintheadTests
         End Using
         Using printer As New StandIn()
             form.PHRefresh.PerformClick()
-            Assert.Equal("N4208-05-00123", form.lblRN.Text)
+            Assert.Equal("N4208-05-00123", form.lblPS.Text)
             Program.ClickToolbar(main, 5)
             Assert.Equal("H203-11-04471", main.OwnedForms.OfType(Of LimitedPHData)().Single().PrintheadSN.Text)
         End Using

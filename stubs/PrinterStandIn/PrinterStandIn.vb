@@ -26,14 +26,16 @@ Module PrinterStandIn
     Const FactoryConfig As String = "UMI;MTD;LW0400;pSI;HT10;CCS;NTI192.168.010.020;NTNPRINTER01;PEY;FC7E;SEG;"
     ReadOnly Mnemonics() As String = {"NTI", "NTN", "UM", "MT", "LW", "pS", "HT", "CC", "PE", "FC", "SE", "EM"}
     ReadOnly Model As String = "N4208", Firmware As String = "10.05", PrinterSerial As String = "N4208-05-00123"
-    ReadOnly HeadSerial As String = "H203-11-04471", HeadId As String = "0203", PrinterKey As String = "5A3C9E01D27F4B68"
+    ReadOnly HeadSerial As String = "H203-11-04471", PrinterKey As String = "5A3C9E01D27F4B68"
+    ReadOnly FirstInstalled As String = "14/03/2019", HeadInstalled As String = "02/11/2023", Installations As Integer = 2
     ReadOnly Languages() As String = {"FRANCAIS", "DEUTSCH"}
     ReadOnly Tokens As New List(Of String)
     ReadOnly Stores As New List(Of Store)
     ReadOnly Files As New List(Of StoredFile)
     Dim ClockBase As DateTime = DateTime.Now, ClockSetAt As DateTime = DateTime.Now
-    Dim LabelsPrinted, Resets, FactoryResets, Calibrations, DotChecks, Packs, LanMode, WizardStep As Integer
+    Dim LabelsPrinted, Resets, FactoryResets, Calibrations, DotChecks, LanMode, WizardStep As Integer
     Dim Inches As Integer = 18500, LastClean As Integer = 18000, CleanInterval As Integer = 2000, Cleans As Integer = 12, HeadCleans As Integer = 3
+    Dim InchesTT As Integer = 6500, DotCheckInches As Integer = 12000     ' ribbon (TT) inches of all Inches; Inches at the last dot check
     Const LabelLength As Integer = 4
     Dim AltCodes, AltCr As Boolean      ' CC1/CC2: STX "~", SOH "^"; CC2 also CR "|"
 
@@ -288,8 +290,8 @@ Module PrinterStandIn
         ElseIf c.StartsWith("KcQQQ;") Then
             Reply(conn, "Kc" & String.Concat(Tokens.Select(Function(t) t & ";")) & vbCr)
         ElseIf c.StartsWith("KcQQP;") Then
-            Reply(conn, "HS" & HeadSerial & ";PS" & PrinterSerial & ";ID" & HeadId & ";CF" & Firmware & ";CD" & CleanDue() &
-                  ";CI" & CleanInterval & ";CN" & Cleans & ";CS" & HeadCleans & ";LC" & LastClean & ";IN" & Inches & ";" & vbCr)
+            Reply(conn, "HS" & HeadSerial & ";PS" & PrinterSerial & ";ID" & FirstInstalled & ";CF" & Firmware & ";CD" & HeadInstalled &
+                  ";CI" & CleanInterval \ 1000 & ";CN" & Cleans & ";CS" & HeadCleans & ";LC" & LastClean & ";IN" & Inches & ";" & vbCr)
         ElseIf c.StartsWith("KcQQp*;") Then
             Reply(conn, HeadReport())
         ElseIf c.StartsWith("KcQQ") Then
@@ -314,6 +316,7 @@ Module PrinterStandIn
             Reply(conn, "REMOVE STOCK" & vbCr & "PRESS OK WHEN DONE" & vbCr)
         ElseIf c = "KHP;" Then
             DotChecks += 1
+            DotCheckInches = Inches
         ElseIf c = "KnRH;" Then
             Reply(conn, "WLAN: NOT INSTALLED" & vbCr)
         ElseIf c.StartsWith("KnC") Then
@@ -329,7 +332,6 @@ Module PrinterStandIn
             Catch ex As ArgumentException
             End Try
         ElseIf c.StartsWith("z") AndAlso c.Length = 2 Then
-            Packs += 1
             For Each s As Store In Stores.Where(Function(m) m.Letter = c.Substring(1))
                 s.Dead = 0
             Next
@@ -444,6 +446,7 @@ Module PrinterStandIn
     Sub Printed()
         LabelsPrinted += 1
         Inches += LabelLength
+        If Setting("MT") = "T" Then InchesTT += LabelLength
     End Sub
 
     Function CleanDue() As String
@@ -459,22 +462,21 @@ Module PrinterStandIn
                 If q = "t*" Then
                     sb.Append(f.Name & "," & f.Data.Length & ", " & f.Type & vbCr)
                 ElseIf q = f.Type OrElse (q = "F" AndAlso f.Type = "S") Then
-                    sb.Append(f.Name & If(f.Title = "", "", "," & f.Title) & vbCr)
+                    sb.Append(f.Name & If(f.Title = "", "", If(f.Type = "S", " ", ",") & f.Title) & vbCr)
                 End If
             Next
         Next
         Return sb.ToString()
     End Function
 
+    ' The engineering report: field i is shown beside the caption that printhead.Designer.vb gives its label (31 and 35 unshown).
     Function HeadReport() As String
-        Dim fields() As String = {"RN" & PrinterSerial, "MN" & Model, "TI" & LabelsPrinted, "PS" & Setting("pS"), "MS" & Setting("MT"),
-            "MT" & Setting("MT"), "MV24", "SM" & Setting("SE"), "MC" & Calibrations, "PR" & Resets, "MX" & Setting("LW"),
-            "UN" & Setting("UM"), "NI" & LanMode, "IK" & PrinterKey, "ID" & HeadId, "IV" & Firmware, "CK" & CleanDue(),
-            "CF" & Firmware, "CD" & CleanDue(), "CV" & Cleans, "IR" & HeadCleans, "IC" & Cleans, "II" & CleanInterval,
-            "LR" & LastClean, "LC" & LastClean, "LI" & Inches, "CS" & HeadCleans, "CE" & (Inches - LastClean), "CR" & Resets,
-            "CT" & FactoryResets, "AI" & Inches, "DC" & DotChecks, "PT" & Packs, "PD" & DotChecks, "NL" & LabelsPrinted,
-            "BD0", "LT" & LabelLength, "LD" & LabelsPrinted, "AD" & DotChecks, "HS" & HeadSerial, "AH" & Setting("HT"),
-            "HT" & Setting("HT"), "AT" & Inches}
+        Dim fields() As String = {"RN3", "MN" & Model, "TI" & HeadSerial, "PS" & PrinterSerial, "MS8", "MT870", "MV26", "SM0F",
+            "MC4", "PR1150", "MX1200", "UN1", "NI" & Installations, "IK" & PrinterKey, "ID" & FirstInstalled, "IV1986",
+            "CK" & PrinterKey, "CF" & Firmware, "CD" & HeadInstalled, "CV1979", "IR1150", "IC0", "II0", "LR1162", "LC0",
+            "LI" & DotCheckInches, "CS" & CleanInterval \ 1000, "CE" & Cleans, "CR" & HeadCleans, "CT" & LastClean, "AI" & Inches,
+            "DC" & DotChecks, "PT" & InchesTT, "PD" & (Inches - InchesTT), "NL" & LabelsPrinted, "BD0", "LT1100", "LD1150",
+            "AD" & CInt(Val(Setting("LW")) * 203 / 100), "HS" & Setting("HT"), "AH" & Setting("HT"), "HT48", "AT37"}
         Return String.Join(";", fields) & ";" & vbCr
     End Function
 
