@@ -449,10 +449,6 @@ Module PrinterStandIn
         If Setting("MT") = "T" Then InchesTT += LabelLength
     End Sub
 
-    Function CleanDue() As String
-        Return If(Inches - LastClean >= CleanInterval, "Y", "N")
-    End Function
-
     ' Per type (L G F C M ...): every module, its free bytes and its files of that type; t*: every file as name,size, type.
     Function Listing(ByVal q As String) As String
         Dim sb As New StringBuilder
