@@ -85,7 +85,7 @@ Public Class fontload
     ''' <summary>
     ''' Returns the file name without folder or extension, e.g. "C:\fonts\arial.ttf" gives "arial"
     ''' and sets FileExtension to "ttf". The extension is always the last three characters, whether
-    ''' or not a dot precedes them.
+    ''' or not a dot precedes them; the name is cut at its last dot.
     ''' </summary>
     Public Function GetName(ByRef storename As String) As String
         Dim more_to_parse As Boolean
@@ -105,12 +105,13 @@ Public Class fontload
         pattern = "." : more_to_parse = False
         While more_to_parse = False
             filel = Len(storename)
-            first_location = InStr(storename, pattern)
+            first_location = InStrRev(storename, pattern)
             If first_location <> 0 Then
-                ' This keeps first_location - 1 characters, the text before the first dot, so
-                ' "my.font.ttf" gives "my".
+                ' This keeps first_location - 1 characters, the text before the last dot, so
+                ' "my.font.ttf" gives "my.font", the name StoreFont_Click finds the file by.
                 name = Strings.Left(storename, (filel - ((filel - first_location) + 1)))
                 storename = name
+                more_to_parse = True
             Else : more_to_parse = True
             End If
         End While

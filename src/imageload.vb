@@ -75,12 +75,13 @@ Public Class imageload
         'Moves all to the left
         While Not (done)
             Limit = Len(storename)
-            LeftPeriod = InStr(storename, SearchChar)
+            LeftPeriod = InStrRev(storename, SearchChar)
             If LeftPeriod Then
-                ' This keeps LeftPeriod - 1 characters, cutting at the first period, e.g.
+                ' This keeps LeftPeriod - 1 characters, cutting at the last period, e.g.
                 ' "logo.bmp" (Limit 8, LeftPeriod 5) gives "logo". A name like "a.b.bmp" ends as
-                ' "a".
+                ' "a.b".
                 storename = Microsoft.VisualBasic.Left(storename, Limit - ((Limit - LeftPeriod) + 1))
+                done = True
             Else
                 done = True
             End If

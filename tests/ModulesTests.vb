@@ -190,6 +190,34 @@ Public Class ModulesTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub StoreFontStoresAFontWhoseFileNameHoldsFurtherDotsUnderItsWholeName()
+        Dim folder As String = TempFolder()
+        Dim ttf As String = Path.Combine(folder, "files", "Serif.Bold.ttf")
+        File.WriteAllBytes(ttf, Enumerable.Range(0, 1000).Select(Function(i) CByte(i Mod 251)).ToArray())
+        MyGlobals.Scaleable_Font_ID = "50"
+        MyGlobals.Bitmap_Font_ID = "100"
+        Using printer As New StandIn()
+            Dim main As Form1 = ReadConfiguration()
+            main.SendFont.PerformClick()
+            Dim loader As fontload = main.OwnedForms.OfType(Of fontload)().Single()
+            Dim sending As SendingFont = CType(GetType(fontload).GetField("SendFont", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(loader), SendingFont)
+            Using answers As New Answers(ttf)
+                loader.ModuleIdent.Text = "D"
+                loader.OpenFileDialog1.InitialDirectory = folder
+                loader.OpenFont.PerformClick()
+                Assert.Equal("Serif.Bold", loader.FontName.Text)
+                loader.StoreFont.PerformClick()
+                WaitUntilHidden(sending)
+            End Using
+            Dim log As String() = printer.Lines()
+            Assert.Contains("iDT50Serif.Bold", log)
+            Assert.Contains("stored: module D S S50 1000 bytes", log)
+            loader.Dispose()
+            main.Dispose()
+        End Using
+    End Sub
+
     ' ParseModuleData's rules, fed the replies a printer may give.
     <Fact>
     Public Sub ListingModuleLinesNameTheModuleAndFreeSpaceLinesShowNonZeroSpaceOnTheFirstQuery()
