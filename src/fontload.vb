@@ -49,19 +49,19 @@ Public Class fontload
             ' GetName also sets FileExtension, which the checks below depend on, so it must run
             ' first.
             Me.FontName.Text = GetName(SendFileName)
-            ' Scalable IDs are two base-62 characters. After a store, the second character is
-            ' advanced. When it reaches 62 it wraps to "0" and carries 1 into the first, e.g.
-            ' values (5, 61) become (6, 0).
+            ' Scalable IDs are two base-62 characters. After a store, the second character of
+            ' Scaleable_Font_ID is advanced. When it reaches 62 it wraps to "0" and carries 1 into
+            ' the first, e.g. values (5, 61) become (6, 0).
             If UCase(FileExtension) = "TTF" Then
                 FontID.MaxLength = 2
                 If font_id_updated Then
-                    tempValue = CInt(base62_to_integer(Mid(Me.FontID.Text, 2, 1)))
+                    tempValue = CInt(base62_to_integer(Mid(Scaleable_Font_ID, 2, 1)))
                     tempValue = tempValue + 1
                     If tempValue = 62 Then
                         ' The Mid statement overwrites one character in place, so the ID keeps its
                         ' length of two.
                         Mid(Scaleable_Font_ID, 2, 1) = "0"
-                        tempValue = CInt(base62_to_integer(Mid(Me.FontID.Text, 1, 1)))
+                        tempValue = CInt(base62_to_integer(Mid(Scaleable_Font_ID, 1, 1)))
                         tempValue = tempValue + 1
                         Mid(Scaleable_Font_ID, 1, 1) = CStr(integer_to_base62(tempValue))
                     Else
@@ -279,9 +279,13 @@ Public Class fontload
                 RawPrinterHelper.SendStringToPrinter(SelectedPrinterDriver, PtrSetup)
             End If
         End If
-        ' The next OpenFont_Click advances the ID shown here.
+        ' The next OpenFont_Click advances the ID shown here, kept as the scalable or the bitmap ID.
         font_id_updated = True
-        Scaleable_Font_ID = FontID.Text
+        If UCase(FileExtension) = "TTF" Then
+            Scaleable_Font_ID = FontID.Text
+        Else
+            Bitmap_Font_ID = FontID.Text
+        End If
     End Sub
 
     ''' <summary>

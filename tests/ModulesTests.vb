@@ -218,6 +218,40 @@ Public Class ModulesTests
         End Using
     End Sub
 
+    ' A bitmap font's ID (here one the user typed) is the one the next bitmap font follows; the scalable ID stays as it was.
+    <Fact>
+    Public Sub StoreFontKeepsABitmapFontsIdForBitmapFontsAndTheScalableIdForTrueTypeFonts()
+        Dim folder As String = TempFolder()
+        Dim ttf As String = Path.Combine(folder, "files", "Serif9.ttf")
+        Dim sfp As String = Path.Combine(folder, "files", "Mono12.sfp")
+        File.WriteAllBytes(ttf, Enumerable.Range(0, 1000).Select(Function(i) CByte(i Mod 251)).ToArray())
+        File.WriteAllBytes(sfp, Enumerable.Range(0, 333).Select(Function(i) CByte(32 + i Mod 90)).ToArray())
+        MyGlobals.Scaleable_Font_ID = "50"
+        MyGlobals.Bitmap_Font_ID = "100"
+        Using printer As New StandIn()
+            Dim main As Form1 = ReadConfiguration()
+            main.SendFont.PerformClick()
+            Dim loader As fontload = main.OwnedForms.OfType(Of fontload)().Single()
+            Dim sending As SendingFont = CType(GetType(fontload).GetField("SendFont", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(loader), SendingFont)
+            Using answers As New Answers(sfp, ttf)
+                loader.ModuleIdent.Text = "D"
+                loader.OpenFileDialog1.InitialDirectory = folder
+                loader.OpenFont.PerformClick()
+                Assert.Equal("100", loader.FontID.Text)
+                loader.FontID.Text = "150"
+                loader.StoreFont.PerformClick()
+                WaitUntilHidden(sending)
+                Assert.Equal("150", MyGlobals.Bitmap_Font_ID)
+                Assert.Equal("50", MyGlobals.Scaleable_Font_ID)
+                loader.OpenFont.PerformClick()
+                Assert.Equal("51", loader.FontID.Text)
+            End Using
+            Assert.Contains("stored: module D F 150 333 bytes", printer.Lines())
+            loader.Dispose()
+            main.Dispose()
+        End Using
+    End Sub
+
     ' ParseModuleData's rules, fed the replies a printer may give.
     <Fact>
     Public Sub ListingModuleLinesNameTheModuleAndFreeSpaceLinesShowNonZeroSpaceOnTheFirstQuery()
