@@ -260,11 +260,15 @@ Public Class fontload
             RawPrinterHelper.SendFileToPrinter(SelectedPrinterDriver, FontFileName)
             SendFont.Hide()
         Else
+            ' The form stays disabled until the thread has sent the file, so Store cannot start a
+            ' second send.
             If selectedport = "LPT" Then
                 ParallelSendThread.Name = "Sending File"
+                Me.Enabled = False
                 ParallelSendThread.Start()
             ElseIf selectedport = "COM" Then
                 SerialSendThread.Name = "Sending File"
+                Me.Enabled = False
                 SerialSendThread.Start()
             End If
         End If
@@ -332,6 +336,7 @@ Public Class fontload
             SerialSendBytes(ProtectModule, 6)
         End If
         Me.SendFont.BeginInvoke(New MethodInvoker(Sub() Me.SendFont.ProgressBar1.Value = 0))
+        Me.BeginInvoke(New MethodInvoker(Sub() Me.Enabled = True))
         Me.SendFont.BeginInvoke(New MethodInvoker(AddressOf Me.SendFont.Hide))
         send_cancelled = False
     End Sub
@@ -355,43 +360,48 @@ Public Class fontload
         hPort = CreateFile(LPTPORT, &H40000000, 2, Security_Attributes, 3, 0, 0)
         Dim ptrarg As New IntPtr(CInt(hPort))
         ' The stream does not own the handle, so closing it leaves hPort open. CloseHandle below
-        ' releases it.
-        fstream = New System.IO.FileStream(ptrarg, IO.FileAccess.ReadWrite, False)
-        binaryWriter = New System.IO.BinaryWriter(fstream)
-        Dim numiterations As Integer = CInt(filelength / numstartbytes)
-        Me.SendFont.ProgressBar1.Maximum = numiterations
-        ReDim buffer(numstartbytes - 1)
-        wholefile = r.ReadBytes(filelength)
-        r.Close()
-        While fsize > 0 And Not send_cancelled
-            If fsize > numstartbytes Then
-                For count As Int32 = 0 To (numstartbytes - 1)
-                    buffer(count) = wholefile(numbytes + count)
-                Next count
-                binaryWriter.Write(buffer)
+        ' releases it, also after a port error.
+        Try
+            fstream = New System.IO.FileStream(ptrarg, IO.FileAccess.ReadWrite, False)
+            binaryWriter = New System.IO.BinaryWriter(fstream)
+            Dim numiterations As Integer = CInt(filelength / numstartbytes)
+            Me.SendFont.BeginInvoke(New MethodInvoker(Sub() Me.SendFont.ProgressBar1.Maximum = numiterations))
+            ReDim buffer(numstartbytes - 1)
+            wholefile = r.ReadBytes(filelength)
+            r.Close()
+            While fsize > 0 And Not send_cancelled
+                If fsize > numstartbytes Then
+                    For count As Int32 = 0 To (numstartbytes - 1)
+                        buffer(count) = wholefile(numbytes + count)
+                    Next count
+                    binaryWriter.Write(buffer)
+                    binaryWriter.Flush()
+                    Me.SendFont.BeginInvoke(New MethodInvoker(AddressOf Me.SendFont.ProgressBar1.PerformStep))
+                Else
+                    ReDim buffer(fsize - 1)
+                    For count As Int32 = 0 To (fsize - 1)
+                        buffer(count) = wholefile(numbytes + count)
+                    Next count
+                    binaryWriter.Write(buffer)
+                    binaryWriter.Flush()
+                    Me.SendFont.BeginInvoke(New MethodInvoker(AddressOf Me.SendFont.ProgressBar1.PerformStep))
+                End If
+                numbytes = numbytes + numstartbytes
+                fsize = fsize - numstartbytes
+            End While
+            If ProtectModule(0) <> 0 Then
+                binaryWriter.Write(ProtectModule)
                 binaryWriter.Flush()
-                Me.SendFont.ProgressBar1.PerformStep()
-            Else
-                ReDim buffer(fsize - 1)
-                For count As Int32 = 0 To (fsize - 1)
-                    buffer(count) = wholefile(numbytes + count)
-                Next count
-                binaryWriter.Write(buffer)
-                binaryWriter.Flush()
-                Me.SendFont.ProgressBar1.PerformStep()
             End If
-            numbytes = numbytes + numstartbytes
-            fsize = fsize - numstartbytes
-        End While
-        If ProtectModule(0) <> 0 Then
-            binaryWriter.Write(ProtectModule)
-            binaryWriter.Flush()
-        End If
-        binaryWriter.Close()
-        fstream.Close()
+            binaryWriter.Close()
+            fstream.Close()
+        Catch ex As Exception
+            MsgBox("Parallel Port Error" & vbCrLf & "Check printer and connection", MsgBoxStyle.Critical, "Parallel Port Error")
+        End Try
         retval = CloseHandle(hPort)
-        Me.SendFont.ProgressBar1.Value = 0
-        Me.SendFont.Hide()
+        Me.SendFont.BeginInvoke(New MethodInvoker(Sub() Me.SendFont.ProgressBar1.Value = 0))
+        Me.BeginInvoke(New MethodInvoker(Sub() Me.Enabled = True))
+        Me.SendFont.BeginInvoke(New MethodInvoker(AddressOf Me.SendFont.Hide))
         send_cancelled = False
     End Sub
     Private Sub TestPrintFont_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TestPrintFont.Click

@@ -106,8 +106,8 @@ Public Class imageload
             MsgBox("You must supply a module ID. This ID is dependent on the printer model", MsgBoxStyle.OKOnly Or MsgBoxStyle.Critical)
             Exit Sub
         End If
-        ' The form stays disabled while the setup command goes out. On the LPT and COM paths the
-        ' file itself is still being sent by its thread when Enabled is set back to True below.
+        ' The form stays disabled while the setup command goes out. On the LPT and COM paths it
+        ' stays disabled until the thread sending the file sets Enabled back to True.
         Enabled = False
         SendImage.Show()
         ' Lets SendImage paint before the blocking sends that follow.
@@ -180,7 +180,7 @@ Public Class imageload
                 RawPrinterHelper.SendStringToPrinter(SelectedPrinterDriver, PtrSetup)
             End If
         End If
-        Enabled = True
+        If Not StopSerialSend.IsAlive And Not StopParallelSend.IsAlive Then Enabled = True
     End Sub
     Private Sub Sending_Serial()
         Dim filesize, readbytes, len1, i, J As Integer
@@ -232,6 +232,7 @@ Public Class imageload
             SerialSendBytes(ProtectModule, 6)
         End If
         SendImage.BeginInvoke(New MethodInvoker(Sub() SendImage.ProgressBar1.Value = 0))
+        BeginInvoke(New MethodInvoker(Sub() Enabled = True))
         SendImage.BeginInvoke(New MethodInvoker(AddressOf SendImage.Hide))
         ' Cleared here so the next send does not stop at once.
         send_cancelled = False
@@ -260,46 +261,51 @@ Public Class imageload
         hPort = CreateFile(LPTPORT, &H40000000, 2, lpSecAttributes, 3, 0, 0)
         dwWritten = New IntPtr(hPort)
         ' ownsHandle is False, so closing fsobj does not release hPort. That is why CloseHandle is
-        ' called after the streams are closed.
-        fsobj = New System.IO.FileStream(dwWritten, System.IO.FileAccess.Write, False)
-        w = New System.IO.BinaryWriter(fsobj)
-        J = CInt(LG / readbytes)
-        SendImage.ProgressBar1.Maximum = J
+        ' called after the streams are closed, or after a port error.
+        Try
+            fsobj = New System.IO.FileStream(dwWritten, System.IO.FileAccess.Write, False)
+            w = New System.IO.BinaryWriter(fsobj)
+            J = CInt(LG / readbytes)
+            SendImage.BeginInvoke(New MethodInvoker(Sub() SendImage.ProgressBar1.Maximum = J))
 
-        ReDim ByteArray(readbytes - 1)
-        fillarray = r.ReadBytes(LG)
-        r.Close()
+            ReDim ByteArray(readbytes - 1)
+            fillarray = r.ReadBytes(LG)
+            r.Close()
 
-        While filesize > 0 And send_cancelled = False
-            If filesize > readbytes Then
-                For i = 0 To readbytes - 1
-                    ByteArray(i) = fillarray(len1 + i)
-                Next
-                w.Write(ByteArray)
+            While filesize > 0 And send_cancelled = False
+                If filesize > readbytes Then
+                    For i = 0 To readbytes - 1
+                        ByteArray(i) = fillarray(len1 + i)
+                    Next
+                    w.Write(ByteArray)
+                    w.Flush()
+                    SendImage.BeginInvoke(New MethodInvoker(AddressOf SendImage.ProgressBar1.PerformStep))
+                Else
+                    ReDim ByteArray(filesize - 1)
+                    For i = 0 To filesize - 1
+                        ByteArray(i) = fillarray(len1 + i)
+                    Next
+                    w.Write(ByteArray)
+                    w.Flush()
+                    SendImage.BeginInvoke(New MethodInvoker(AddressOf SendImage.ProgressBar1.PerformStep))
+                End If
+                len1 = len1 + readbytes
+                filesize = filesize - readbytes
+            End While
+            'sends protection if it needs to be sent
+            If ProtectModule(0) <> 0 Then
+                w.Write(ProtectModule)
                 w.Flush()
-                SendImage.ProgressBar1.PerformStep()
-            Else
-                ReDim ByteArray(filesize - 1)
-                For i = 0 To filesize - 1
-                    ByteArray(i) = fillarray(len1 + i)
-                Next
-                w.Write(ByteArray)
-                w.Flush()
-                SendImage.ProgressBar1.PerformStep()
             End If
-            len1 = len1 + readbytes
-            filesize = filesize - readbytes
-        End While
-        'sends protection if it needs to be sent
-        If ProtectModule(0) <> 0 Then
-            w.Write(ProtectModule)
-            w.Flush()
-        End If
-        w.Close()
-        fsobj.Close()
+            w.Close()
+            fsobj.Close()
+        Catch ex As Exception
+            MsgBox("Parallel Port Error" & vbCrLf & "Check printer and connection", MsgBoxStyle.Critical, "Parallel Port Error")
+        End Try
         retval = CloseHandle(hPort)
-        SendImage.ProgressBar1.Value = 0
-        SendImage.Hide()
+        SendImage.BeginInvoke(New MethodInvoker(Sub() SendImage.ProgressBar1.Value = 0))
+        BeginInvoke(New MethodInvoker(Sub() Enabled = True))
+        SendImage.BeginInvoke(New MethodInvoker(AddressOf SendImage.Hide))
         send_cancelled = False
     End Sub
     Private Sub TestPrintImage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TestPrintImage.Click

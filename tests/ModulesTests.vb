@@ -252,6 +252,33 @@ Public Class ModulesTests
         End Using
     End Sub
 
+    ' The form stays disabled while its thread sends, so a second click on Store sends nothing.
+    <Fact>
+    Public Sub StoreImageClickedAgainWhileTheImageIsSentSendsItOnce()
+        Dim folder As String = TempFolder()
+        Dim bmp As String = Path.Combine(folder, "files", "Crest.bmp")
+        File.WriteAllBytes(bmp, Enumerable.Range(0, 3000).Select(Function(i) CByte(i Mod 7)).ToArray())
+        Using printer As New StandIn()
+            Dim main As Form1 = ReadConfiguration()
+            main.SendImage.PerformClick()
+            Dim loader As imageload = main.OwnedForms.OfType(Of imageload)().Single()
+            Dim sending As SendingImage = CType(GetType(imageload).GetField("SendImage", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(loader), SendingImage)
+            Using answers As New Answers(bmp)
+                loader.ModuleIdent.Text = "A"
+                loader.OpenFileDialog1.InitialDirectory = folder
+                loader.OpenImage.PerformClick()
+                loader.StoreImage.PerformClick()
+                loader.StoreImage.PerformClick()
+                WaitUntilHidden(sending)
+                Assert.True(loader.Enabled)
+            End Using
+            Dim log As String() = printer.Lines()
+            Assert.Equal({"IABCrest", "stored: module A G Crest 3000 bytes"}, log.Where(Function(l) l.Contains("Crest")))
+            loader.Dispose()
+            main.Dispose()
+        End Using
+    End Sub
+
     ' ParseModuleData's rules, fed the replies a printer may give.
     <Fact>
     Public Sub ListingModuleLinesNameTheModuleAndFreeSpaceLinesShowNonZeroSpaceOnTheFirstQuery()
