@@ -136,7 +136,7 @@ Public Class fontload
         asc_ext_cr = Asc(DMXCR)
         ' This leaves ProtectModule all zeros. The send threads treat ProtectModule(0) = 0 as "no
         ' protect command to append".
-        ReDim ProtectModule(6)
+        ReDim ProtectModule(5)
         If ModuleIdent.Text = "" Then
             MsgBox("You must supply a module ID. This ID is dependent on the printer model", MsgBoxStyle.Critical)
             Exit Sub
@@ -228,6 +228,10 @@ Public Class fontload
                 parallel_returnvals = RawPrinterHelper.SendBytesToPrinter(SelectedPrinterDriver, pDevMode5, 8)
                 Marshal.FreeCoTaskMem(pDevMode5)
             ElseIf UCase(FileExtension) = "SFP" Or UCase(FileExtension) = "SFL" Then
+                ' getid holds the setup without the unprotect command, so that goes first.
+                If ProtectModule(0) <> 0 Then
+                    RawPrinterHelper.SendStringToPrinter(SelectedPrinterDriver, STX & "Kp" & UCase(ModuleIdent.Text) & "0" & DMXCR)
+                End If
                 Dim pDevMode5 As IntPtr = Marshal.AllocCoTaskMem(16)
                 Marshal.Copy(getid, 0, pDevMode5, 16)
                 serial_returnvals = RawPrinterHelper.SendBytesToPrinter(SelectedPrinterDriver, pDevMode5, 16)
@@ -241,6 +245,9 @@ Public Class fontload
                         ParallelSendBytes(size_string(count))
                     Next count
                 ElseIf UCase(FileExtension) = "SFP" Or UCase(FileExtension) = "SFL" Then
+                    If ProtectModule(0) <> 0 Then
+                        ParallelSend(STX & "Kp" & UCase(ModuleIdent.Text) & "0" & DMXCR)
+                    End If
                     For count = 0 To 15
                         ParallelSendBytes(getid(count))
                     Next count
@@ -277,7 +284,7 @@ Public Class fontload
             If SelectedPrinterDriver <> "" Then
                 RawPrinterHelper.SendStringToPrinter(SelectedPrinterDriver, PtrSetup)
             End If
-        ElseIf UCase(ModuleIdent.Text) = "X" And ProtectedMods Then
+        ElseIf UCase(ModuleIdent.Text) = "X" And ProtectModule(0) <> 0 Then
             PtrSetup = STX & "KpX1" & DMXCR
             If SelectedPrinterDriver <> "" Then
                 RawPrinterHelper.SendStringToPrinter(SelectedPrinterDriver, PtrSetup)
@@ -426,8 +433,8 @@ Public Class fontload
 
     End Sub
     ''' <summary>
-    ''' The clear command is STX, q, module, CR. It is sent only when a parallel or serial port is
-    ''' selected.
+    ''' The clear command is STX, q, module, CR. It is sent through the selected driver, parallel
+    ''' port or serial port.
     ''' </summary>
     Private Sub ClearModule_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClearModule.Click
         Dim clear_module As String
@@ -435,7 +442,9 @@ Public Class fontload
         ReturnValue = MessageBox.Show("This will completely clear the selected module. Data recovery is NOT possible." & vbCrLf & "Continue?", "CLEAR MODULE", MessageBoxButtons.YesNo)
         If ReturnValue = DialogResult.Yes Then
             clear_module = STX & "q" & UCase(ModuleIdent.Text) & vbCr
-            If selectedport = "LPT" Then
+            If SelectedPrinterDriver <> "" Then
+                RawPrinterHelper.SendStringToPrinter(SelectedPrinterDriver, clear_module)
+            ElseIf selectedport = "LPT" Then
                 ParallelSend(clear_module)
             ElseIf selectedport = "COM" Then
                 SerialSend(clear_module)

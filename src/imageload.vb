@@ -101,7 +101,7 @@ Public Class imageload
         Dim newDir As System.IO.DirectoryInfo
         Dim STXByte As Integer = Asc(STX)
         Dim DMXCRByte As Integer = Asc(DMXCR)
-        ProtectModule = New Byte(6) {}
+        ProtectModule = New Byte(5) {}
         If ModuleIdent.Text = "" Then
             MsgBox("You must supply a module ID. This ID is dependent on the printer model", MsgBoxStyle.OKOnly Or MsgBoxStyle.Critical)
             Exit Sub
@@ -174,7 +174,7 @@ Public Class imageload
             If SelectedPrinterDriver <> "" Then
                 RawPrinterHelper.SendStringToPrinter(SelectedPrinterDriver, PtrSetup)
             End If
-        ElseIf UCase(ModuleIdent.Text) = "X" And ProtectedMods = True Then
+        ElseIf UCase(ModuleIdent.Text) = "X" Then
             PtrSetup = STX & "KpX1" & DMXCR
             If SelectedPrinterDriver <> "" Then
                 RawPrinterHelper.SendStringToPrinter(SelectedPrinterDriver, PtrSetup)
@@ -330,9 +330,10 @@ Public Class imageload
         If CheckIfChooseCancel = DialogResult.Yes Then
             'Clears module by specific identifier
             ClearCommand = STX & "q" & UCase(ModuleIdent.Text) & vbCr
-            ' Only the LPT and COM paths send the clear command. With no port selected, nothing is
-            ' sent.
-            If selectedport = "LPT" Then
+            ' With no driver or port selected, nothing is sent.
+            If SelectedPrinterDriver <> "" Then
+                RawPrinterHelper.SendStringToPrinter(SelectedPrinterDriver, ClearCommand)
+            ElseIf selectedport = "LPT" Then
                 ParallelSend(ClearCommand)
             ElseIf selectedport = "COM" Then
                 SerialSend(ClearCommand)
