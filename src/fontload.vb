@@ -35,9 +35,11 @@ Public Class fontload
             .Filter = "Fonts *.ttf;*.sfp;*.sfl|*.ttf;*.sfp;*.sfl"
             .FilterIndex = 1
             .Multiselect = False
+            .FileName = ""
             .ShowDialog()
         End With
-        ' An empty FileName skips everything below, so the buttons stay as they were.
+        ' A cancelled dialog leaves FileName empty, which skips everything below, so the buttons
+        ' stay as they were.
         SendFileName = OpenFileDialog1.FileName
         If SendFileName <> "" Then
             Me.StoreFont.Enabled = True
@@ -480,7 +482,7 @@ Public Class fontload
         Else
             Me.OpenFont.Text = StringData(52).TextToUse
         End If
-        If StringData(46).TranslatedText <> "" Then
+        If StringData(45).TranslatedText <> "" Then
             Me.ClearModule.Text = StringData(45).TranslatedText
         Else
             Me.ClearModule.Text = StringData(45).TextToUse
@@ -536,6 +538,8 @@ Public Class fontload
                     If PrinterCode = "Motorola" Then
                         ModuleIdent.Text = "D"
                     ElseIf PrinterCode = "Toshiba" Then
+                        ModuleIdent.Text = "A"
+                    ElseIf PrinterCode = "Nios" Then
                         ModuleIdent.Text = "A"
                     Else
                         ModuleIdent.Text = ""
