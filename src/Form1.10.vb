@@ -68,12 +68,15 @@ Partial Public Class Form1
 		' are applied to them.
 		FindHardwarePorts() 'Determine installed and available serial and parallel ports
 		Dim Filename As String
-		' StreamReader throws if DPCU2.ini is absent, so the file must exist in the current
-		' directory.
+		' Without DPCU2.ini in the current directory (a first run) the contents are empty and
+		' every port keeps its defaults.
 		Filename = CurDir() & "\DPCU2.ini"
-		reader = New IO.StreamReader(Filename)
-		contents = reader.ReadToEnd
-		reader.Close()
+		contents = ""
+		If IO.File.Exists(Filename) Then
+			reader = New IO.StreamReader(Filename)
+			contents = reader.ReadToEnd
+			reader.Close()
+		End If
 		' Entries are separated by ':' and their fields by ';'. Serial entries are name;baud;word
 		' length;control codes, and parallel entries are name;control codes.
 		INIString = contents.Split(":")
@@ -112,22 +115,22 @@ Partial Public Class Form1
 			PrinterListview.Items.Item(0).Selected = True
 			SelectedPrinterPort = PrinterListview.Items.Item(0).Text & ", Port"
 			If PrinterListview.Items.Item(0).SubItems.Count < 2 Then
-				' Items without subitems are bare ports, and the first four characters give the
-				' port, e.g. "LPT1, Port" gives "LPT1".
+				' Items without subitems are bare ports, and their text is the port's name, e.g.
+				' "LPT1" or "COM10".
 				If UCase(Mid(PrinterListview.Items.Item(0).Text, 1, 3)) = "LPT" Then
-					HostSelectedPort.Text = Mid(PrinterListview.Items.Item(0).Text, 1, 4)
+					HostSelectedPort.Text = PrinterListview.Items.Item(0).Text
 					HostSerialPortBaudRate.Visible = False
 					HostSerialPortDataBits.Visible = False
 					Label2.Visible = False
 					Label3.Visible = False
 				ElseIf UCase(Mid(PrinterListview.Items.Item(0).Text, 1, 3)) = "COM" Then
-					HostSelectedPort.Text = Mid(PrinterListview.Items.Item(0).Text, 1, 4)
+					HostSelectedPort.Text = PrinterListview.Items.Item(0).Text
 					HostSerialPortBaudRate.Visible = True
 					HostSerialPortDataBits.Visible = True
 					Label2.Visible = True
 					Label3.Visible = True
 				End If
-				StatusBar1.Panels(1).Text = Mid(PrinterListview.Items.Item(0).Text, 1, 4)
+				StatusBar1.Panels(1).Text = PrinterListview.Items.Item(0).Text
 			End If
 			Me.ActiveControl = PrinterListview
 		End If

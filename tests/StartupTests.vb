@@ -1,3 +1,4 @@
+Imports System.IO
 Imports ConfigDB
 
 ' The start (Form1_Load): database, ports from the registry, DPCU2.ini, the host list.
@@ -30,6 +31,25 @@ Public Class StartupTests
         Assert.Equal(0, main.PrinterListview.Items.Count)
         Assert.DoesNotContain("COM1", main.HostSelectedPort.Items.Cast(Of Object)().Select(Function(i) CStr(i)))
         main.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub StartWithoutTheSettingsFileKeepsThePortDefaults()
+        Dim ini As String = Path.Combine(CurDir(), "DPCU2.ini")
+        Dim saved As String = File.ReadAllText(ini)
+        File.Delete(ini)
+        Try
+            Using printer As New StandIn()
+                Dim main As Form1 = Program.Start()
+                Assert.Equal("COM1", main.PrinterListview.Items(0).Text)
+                Assert.Equal("COM1", main.HostSelectedPort.Text)
+                Assert.Equal("9600", main.HostSerialPortBaudRate.Text)
+                Assert.Equal("Standard", main.HostControlCodes.Text)
+                main.Dispose()
+            End Using
+        Finally
+            File.WriteAllText(ini, saved)
+        End Try
     End Sub
 
 End Class
