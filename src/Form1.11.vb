@@ -151,9 +151,9 @@ Partial Public Class Form1
 
         Dim Lversion As Integer
         ' The major version is read from the first three characters of TextBox3. For example,
-        ' "10.2" gives "10." and then 10, and "6.03" gives "6.0" and then 6. CInt rounds, so "5.6"
-        ' gives 6. An empty box gives 0.
-        Lversion = CInt(Val(Mid$(TextBox3.Text, 1, 3)))
+        ' "10.2" gives "10." and then 10, and "6.03" gives "6.0" and then 6. Fix drops the
+        ' fraction, so "5.6" gives 5. An empty box gives 0.
+        Lversion = Fix(Val(Mid$(TextBox3.Text, 1, 3)))
         ' Applies only when the model starts with "S". It exits whether or not an earlier error
         ' was reported.
         If Mid(PrinterModel, 1, 1) = "S" And Lversion < 6 Then
@@ -325,6 +325,12 @@ Partial Public Class Form1
                         ParseConfigQueryRegExp(PtrResponseString)
                 End Select
                 StatusBar1.Panels(0).Text = "Completed Querying using printer driver"
+            Else
+                MsgBox("Error communicating with printer." & vbCrLf & "Check printer driver advanced settings " & Chr(34) & "Print directly to printer" & Chr(34) & " is checked and try again.", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, SOLDANEXMsgBoxTitle)
+                ReadError = True
+                Cursor = Cursors.Arrow
+                progress.Hide()
+                StatusBar1.Panels(0).Text = ""
             End If
         ElseIf Mid(HostSelectedPort.Text, 1, 3) = "COM" And Not ReadError Then
             Try

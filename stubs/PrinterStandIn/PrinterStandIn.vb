@@ -22,10 +22,11 @@ Module PrinterStandIn
         Public Data As Byte()
     End Class
 
-    ' The starting state (agreed with the database: model N4208 of family Nios).
+    ' The starting state (agreed with the database: model N4208 of family Nios). STANDIN_MODEL and
+    ' STANDIN_FIRMWARE in the environment give another model and firmware.
     Const FactoryConfig As String = "UMI;MTD;LW0400;pSI;HT10;CCS;NTI192.168.010.020;NTNPRINTER01;PEY;FC7E;SEG;"
     ReadOnly Mnemonics() As String = {"NTI", "NTN", "UM", "MT", "LW", "pS", "HT", "CC", "PE", "FC", "SE", "EM"}
-    ReadOnly Model As String = "N4208", Firmware As String = "10.05", PrinterSerial As String = "N4208-05-00123"
+    ReadOnly Model As String = If(Environment.GetEnvironmentVariable("STANDIN_MODEL"), "N4208"), Firmware As String = If(Environment.GetEnvironmentVariable("STANDIN_FIRMWARE"), "10.05"), PrinterSerial As String = "N4208-05-00123"
     ReadOnly HeadSerial As String = "H203-11-04471", PrinterKey As String = "5A3C9E01D27F4B68"
     ReadOnly FirstInstalled As String = "14/03/2019", HeadInstalled As String = "02/11/2023", Installations As Integer = 2
     ReadOnly Languages() As String = {"FRANCAIS", "DEUTSCH"}
