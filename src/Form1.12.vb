@@ -10,7 +10,7 @@ Partial Public Class Form1
     ''' </summary>
     Sub ConfigurePrinter()
 
-        Dim index As Short
+        Dim index As Short = -1
         Dim EMPar As String
         Dim L As Short
         Dim controlname As String
@@ -37,8 +37,8 @@ Partial Public Class Form1
                 Do
                     ' Several settings can share the same display text, so every match in
                     ' Selections is tried and only a command starting with this control's name is
-                    ' kept. The loop ends with index at -1, so the next search begins at element
-                    ' 0.
+                    ' kept. index starts at -1 and each loop ends with it at -1, so every search
+                    ' begins at element 0.
                     index = Array.IndexOf(Selections, TempValue, index + 1)
                     If index <> -1 Then
                         If StrComp(Mid(CommandValue(index), 1, Len(controlname)), controlname) = 0 Then
@@ -56,13 +56,14 @@ Partial Public Class Form1
                 If UnitsOfMeasure = "Metric" Then
                     maxcompareval = Math.Round(maxwidth * 25.4 * 10)
                 Else
-                    maxcompareval = maxwidth
+                    maxcompareval = maxwidth * 10
                 End If
 
                 ' At the full head width, label width is sent as 9999 in place of a number. In
                 ' metric the limit is the head width in inches taken to tenths of a millimetre:
-                ' 4.1 inches gives 1041, matched by 104.1 on the control.
-                If StrComp(CType(num, Control).Name, "LW") = 0 And CInt(NumericValue * 10) = maxcompareval Then
+                ' 4.1 inches gives 1041, matched by 104.1 on the control. In inches it is the
+                ' head width times ten: 41, matched by 4.10 on the control.
+                If StrComp(CType(num, Control).Name, "LW") = 0 And NumericValue * 10 = maxcompareval Then
                     configcommand = "9999"
                 Else
                     ' The number of decimal places sets the scale of the number sent: 4.25 with

@@ -47,6 +47,7 @@ Partial Public Class Form1
             commandReaderP.Close()
             myConnection.Close()
         Catch myException As Exception
+            myConnection.Close()
             MsgBox(myException.Message & " " & myException.ToString)
         End Try
 
@@ -147,6 +148,7 @@ Partial Public Class Form1
                     End If
                     i = i + 1
                 Loop While i < selections_count
+                i = 0
                 Do
                     Index = Array.IndexOf(Selections, "203 Dots per Inch", Index + 1)
                     If Index <> -1 Then
@@ -157,6 +159,7 @@ Partial Public Class Form1
                     End If
                     i = i + 1
                 Loop While i < selections_count
+                selections_count = selections_count - Counter
             ElseIf Mid(PrinterModel, ReadTextFrom, 1) = "4" Then
                 ' This controls setting DPI value for Thermal Transfer printers
                 Do
@@ -169,6 +172,7 @@ Partial Public Class Form1
                     End If
                     i = i + 1
                 Loop While i < selections_count
+                i = 0
                 Do
                     Index = Array.IndexOf(Selections, "152 Dots per Inch", Index + 1)
                     If Index <> -1 Then
@@ -179,6 +183,7 @@ Partial Public Class Form1
                     End If
                     i = i + 1
                 Loop While i < selections_count
+                selections_count = selections_count - Counter
             ElseIf Mid(PrinterModel, ReadTextFrom, 1) = "6" Then
                 ' This controls setting DPI value for Direct Thermal printers
                 Do
@@ -200,7 +205,7 @@ Partial Public Class Form1
 
             ' IndexOf on an Object array compares with Equals. A boxed Integer 133 only matches if
             ' MnemonicLink was read back as a boxed Integer, not as another numeric type.
-            Index = Array.IndexOf(SelectionsKey, 133, Index + 1)
+            Index = Array.IndexOf(SelectionsKey, 133)
             If Index <> -1 Then
                 If PrinterCode = "Motorola" Then
                     ' The first character of TextBox3 decides which printer language stays. "Z"
@@ -338,6 +343,7 @@ Partial Public Class Form1
         Catch myException As Exception
             ' Any failure stops the rest of the load where it happened. Arrays not yet reached
             ' keep their earlier contents, or stay at 1001 slots if they were never trimmed.
+            myConnection.Close()
             MsgBox(myException.Message & " " & myException.ToString)
         End Try
 
