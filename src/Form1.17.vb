@@ -397,7 +397,7 @@ Partial Public Class Form1
                     Call CheckPorts()
                     If Mid(HostSelectedPort.Text, 1, 3) = "COM" Then
                         If CheckComStatus() = True Then
-                            Dim writebuffer(2000) As Byte
+                            Dim writebuffer(Len(configurestring)) As Byte
                             Dim leng As Integer
                             Dim k As Integer
                             leng = Len(configurestring)
@@ -480,7 +480,9 @@ Partial Public Class Form1
         Dim Tokens() As String
         Dim retval As Integer
 
-        file = New StreamReader(FileToOpen)
+        ' SaveConfigFile writes one byte per character through Asc, in the ANSI code page, so the
+        ' file is read back in the same code page.
+        file = New StreamReader(FileToOpen, System.Text.Encoding.GetEncoding(System.Globalization.CultureInfo.CurrentCulture.TextInfo.ANSICodePage))
 
         InvalidFile = False
         retval = System.Globalization.CultureInfo.CurrentCulture.TextInfo.ANSICodePage

@@ -391,4 +391,126 @@ Public Class ConfigurationTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub FullHeadWidthIsSentAsTheFullWidthCode()
+        Using printer As New StandIn()
+            Dim main As Form1 = Program.Start()
+            Using answers As New Answers()
+                Program.ClickToolbar(main, 0)
+            End Using
+            Dim lw As NumericUpDown = Num(main.MediaTab, "LW")
+            lw.Value = 4.1D
+            Using answers As New Answers("No")
+                Program.ClickToolbar(main, 1)
+            End Using
+            Assert.Contains("KcUMI;MTD;LW9999;pSI;HT10;PEY;FC7E;CCS;NTI192.168.010.020;NTNPRINTER01;", printer.Lines())
+            lw.Value = 4.06D
+            Program.CallPrivate(main, "ConfigurePrinter")
+            Assert.StartsWith(MyGlobals.STX & "KcUMI;MTD;LW406;", main.configurestring)
+
+            ' A printer set to millimetres: the full width is 104.1 on the control.
+            Combo(main.Configuration, "UM").SelectedItem = "Metric"
+            Using answers As New Answers("No")
+                Program.ClickToolbar(main, 1)
+            End Using
+            Using answers As New Answers()
+                Program.ClickToolbar(main, 0)
+            End Using
+            lw = Num(main.MediaTab, "LW")
+            Assert.Equal(104.1D, lw.Maximum)
+            lw.Value = 104.1D
+            Program.CallPrivate(main, "ConfigurePrinter")
+            Assert.StartsWith(MyGlobals.STX & "KcUMM;MTD;LW9999;", main.configurestring)
+            lw.Value = 104D
+            Program.CallPrivate(main, "ConfigurePrinter")
+            Assert.StartsWith(MyGlobals.STX & "KcUMM;MTD;LW1040;", main.configurestring)
+            main.Dispose()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ChoiceAtTheStartOfTheSelectionsIsSent()
+        Using printer As New StandIn()
+            Dim main As Form1 = Program.Start()
+            Dim mt As New ComboBox With {.Name = "MT"}
+            mt.Items.AddRange(New Object() {"Direct Thermal", "Thermal Transfer"})
+            main.MediaTab.Controls.Add(mt)
+            main.Selections = {"Direct Thermal", "Thermal Transfer"}
+            main.CommandValue = {"MTD", "MTT"}
+            main.SelectionsKey = New Object() {2, 2}
+            main.selections_count = 2
+            mt.SelectedItem = "Direct Thermal"
+            Program.CallPrivate(main, "ConfigurePrinter")
+            Assert.Equal(MyGlobals.STX & "KcMTD;" & vbCrLf, main.configurestring)
+            mt.SelectedItem = "Thermal Transfer"
+            Program.CallPrivate(main, "ConfigurePrinter")
+            Assert.Equal(MyGlobals.STX & "KcMTT;" & vbCrLf, main.configurestring)
+            main.Dispose()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SavedFileKeepsAccentedText()
+        Dim saved As String = TempFile("accented.cfg")
+        Dim name As String = "IMPRESORA-" & ChrW(209) & ChrW(201)
+        Using printer As New StandIn()
+            Dim main As Form1 = Program.Start()
+            Using answers As New Answers()
+                Program.ClickToolbar(main, 0)
+            End Using
+            main.CommTab.Controls("NTN").Text = name
+            Using answers As New Answers(saved)
+                main.MenuItem3.PerformClick()
+            End Using
+            main.Dispose()
+        End Using
+        Dim reopened As Form1
+        Using answers As New Answers("OK")
+            reopened = Program.Start()
+        End Using
+        Using answers As New Answers(saved)
+            reopened.MenuItem2.PerformClick()
+        End Using
+        Assert.False(MyGlobals.InvalidFile)
+        Assert.Equal(name, reopened.CommTab.Controls("NTN").Text)
+        reopened.Dispose()
+        File.Delete(saved)
+    End Sub
+
+    <Fact>
+    Public Sub LongConfigurationIsSentWholeOverTheSerialPort()
+        Using printer As New StandIn()
+            Dim main As Form1 = Program.Start()
+            Using answers As New Answers()
+                Program.ClickToolbar(main, 0)
+            End Using
+            ' 312 settings of seven characters each, every one with its own two-letter mnemonic.
+            For Each first As Char In "QRVXYZ"
+                For Each second As Char In "ABCDEFGHIJKLMNOPQRSTUVWXYZabcdefghijklmnopqrstuvwxyz"
+                    main.MediaTab.Controls.Add(New NumericUpDown With {.Name = first & second, .Maximum = 9999, .Value = 1000})
+                Next
+            Next
+            Using answers As New Answers("No")
+                Program.ClickToolbar(main, 1)
+                Assert.Equal(New String() {"Do you want to save the configuration just sent?"}, answers.Messages.ToArray())
+            End Using
+            Assert.Contains(printer.Lines(), Function(l) l.StartsWith("KcUMI;MTD;LW400;QA1000;QB1000;"))
+            ' The stand-in logs only the start of a command: ask it for the settings it now holds.
+            Using client As New Net.Sockets.TcpClient("127.0.0.1", CInt(Environment.GetEnvironmentVariable("CONFIGDB_COM1")))
+                Dim line As Net.Sockets.NetworkStream = client.GetStream()
+                Dim query() As Byte = Text.Encoding.ASCII.GetBytes(ChrW(2) & "KcQQQ;" & vbCr)
+                line.Write(query, 0, query.Length)
+                Dim reply As New Text.StringBuilder
+                Do
+                    Dim b As Integer = line.ReadByte()
+                    If b < 0 OrElse b = 13 Then Exit Do
+                    reply.Append(ChrW(b))
+                Loop
+                Assert.Contains(";QA1000;QB1000;", reply.ToString())
+                Assert.Contains(";Zy1000;Zz1000;", reply.ToString())
+            End Using
+            main.Dispose()
+        End Using
+    End Sub
+
 End Class
