@@ -35,7 +35,7 @@ Partial Public Class Form1
             ' block turns it off on both success and failure.
             tmrReadCommPort.Enabled = True
             'Open the com port 
-            m_CommPort.Open(CInt(Mid(HostSelectedPort.Text, 4, 1)), Val(HostSerialPortBaudRate.Text), Val(HostSerialPortDataBits.Text), Rs232.DataParity.Parity_None, Rs232.DataStopBit.StopBit_1, 8192)
+            m_CommPort.Open(CInt(Mid(HostSelectedPort.Text, 4)), Val(HostSerialPortBaudRate.Text), Val(HostSerialPortDataBits.Text), Rs232.DataParity.Parity_None, Rs232.DataStopBit.StopBit_1, 8192)
             m_CommPort.Write(System.Text.Encoding.ASCII.GetBytes(QueryCommand))  ' We do not add CR since commands are sent with control codes 
             ' The sleep gives the printer data_delay milliseconds to answer. DoEvents then lets a
             ' pending timer tick run on this thread and read the reply into PtrResponseString
@@ -132,7 +132,7 @@ Partial Public Class Form1
                 selectedport = "COM"
                 ' Port number, baud rate and data bits are stored when the port is picked.
                 ' Changing only the baud or data-bit boxes does not update these values here.
-                ComPortNumber = Mid(HostSelectedPort.Text, 4, 1)
+                ComPortNumber = Mid(HostSelectedPort.Text, 4)
                 ComPortBaud = Val(HostSerialPortBaudRate.Text)
                 ComPortDataBits = HostSerialPortDataBits.Text
                 HostSerialPortBaudRate.Visible = True
