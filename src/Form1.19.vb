@@ -54,8 +54,10 @@ Partial Public Class Form1
 
                 ' Walks backward so removing a control does not shift controls not yet visited.
                 Do While l >= 0
+                    ' Disposing a label (and the font made for it) also removes it from the tab.
                     If Mid(Me.ModulesTab.Controls.Item(l).Name, 1, 6) = "Module" Then
-                        Me.ModulesTab.Controls.Remove(Me.ModulesTab.Controls.Item(l))
+                        Me.ModulesTab.Controls.Item(l).Font.Dispose()
+                        Me.ModulesTab.Controls.Item(l).Dispose()
                     End If
                     l = l - 1
                 Loop
@@ -194,14 +196,15 @@ Partial Public Class Form1
 
                                     Mid(Scaleable_Font_ID, 1, 1) = integer_to_base62(monum)
                                 Else
-                                    ' A one-character Scaleable_Font_ID gets the new digit and a
-                                    ' leading "5".
+                                    ' The first character is the name's, and a one-character
+                                    ' Scaleable_Font_ID gets the new digit after it.
                                     If Len(Scaleable_Font_ID) > 1 Then
+                                        Mid(Scaleable_Font_ID, 1, 1) = Mid(instance(l).File_Name, 2, 1)
                                         Mid(Scaleable_Font_ID, 2, 1) = integer_to_base62(monum)
                                     Else
 
                                         Mid(Scaleable_Font_ID, 1, 1) = integer_to_base62(monum)
-                                        Scaleable_Font_ID = "5" + Scaleable_Font_ID
+                                        Scaleable_Font_ID = Mid(instance(l).File_Name, 2, 1) + Scaleable_Font_ID
                                     End If
                                 End If
                             End If
@@ -307,7 +310,7 @@ Partial Public Class Form1
                     If substring2 <> "" Then SendDataString(substring2)
                 Case "C"
                     substring2 = STX + "L" + DMXCR
-                    substring2 = substring2 + "e" + Mid(ListBox1.Text, 12) + DMXCR
+                    substring2 = substring2 + "e" + substring + DMXCR
                     substring2 = substring2 + "E"
                     SendDataString(substring2)
             End Select
@@ -396,10 +399,14 @@ Partial Public Class Form1
                 mem = ListView1.SelectedItems.Item(test).SubItems(1).Text
 
                 ' Y and X need a second confirmation. No leaves the method at once, skipping later
-                ' selections and the closing KpY1 or KpX1.
+                ' selections, after locking again the modules earlier selections unlocked.
                 If mem = "Y" Or mem = "X" Then
                     chk = MsgBox("This file is stored on a protected module. Are you sure you want to delete it?", MsgBoxStyle.YesNo, "Protected File")
-                    If chk = MsgBoxResult.No Then Exit Sub
+                    If chk = MsgBoxResult.No Then
+                        If InStr(substring, "Y") > 0 Then SendDataString(STX + "KpY1" & DMXCR)
+                        If InStr(substring, "X") > 0 Then SendDataString(STX + "KpX1" & DMXCR)
+                        Exit Sub
+                    End If
                 End If
 
                 If (typestr = "F") Then
@@ -459,14 +466,10 @@ Partial Public Class Form1
                 End If
 
             End If
-            ' mem holds only the module of the last processed item.
-            If mem = "Y" Then
-                substring = STX + "KpY1" & DMXCR
-                SendDataString(substring)
-            ElseIf mem = "X" Then
-                substring = STX + "KpX1" & DMXCR
-                SendDataString(substring)
-            End If
+            ' substring still names every module of the selection, so each protected one is
+            ' locked again.
+            If InStr(substring, "Y") > 0 Then SendDataString(STX + "KpY1" & DMXCR)
+            If InStr(substring, "X") > 0 Then SendDataString(STX + "KpX1" & DMXCR)
             cmdRefreshModuleData_exp()
         End If
     End Sub

@@ -248,6 +248,38 @@ Public Class ModulesTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ANewScalableIdTakesBothCharactersFromTheHighestListedId()
+        Using printer As New StandIn()
+            Dim main As Form1 = Program.Start()
+            SetField(main, "FirstRun", False)
+            SetField(main, "FileType", "F")
+            MyGlobals.Scaleable_Font_ID = "50"
+            Program.CallPrivate(main, "ParseModuleData", "MODULE: A" & vbCr & "S61,SIXTY" & vbCr)
+            Assert.Equal("62", MyGlobals.Scaleable_Font_ID)
+            main.Dispose()
+        End Using
+    End Sub
+
+    ' The single-query listing (fastMod) shows the files in ListView1; a test print acts on the row selected there.
+    <Fact>
+    Public Sub WithTheSingleQueryListingRestoringASavedConfigurationNamesTheSelectedRow()
+        Using printer As New StandIn()
+            MyGlobals.fastMod = True
+            Try
+                Dim main As Form1 = ReadConfiguration()
+                Dim setup As ListViewItem = main.ListView1.Items.Cast(Of ListViewItem)().Single(Function(i) i.Text = "SETUP1")
+                setup.Selected = True
+                Application.DoEvents()
+                main.PrintLabel.PerformClick()
+                Assert.Contains("L eSETUP1", printer.Lines())
+                main.Dispose()
+            Finally
+                MyGlobals.fastMod = False
+            End Try
+        End Using
+    End Sub
+
     ' Starts the program, reads the configuration (toolbar 0: the printer code decides the module queries)
     ' and shows the Modules tab.
     Private Shared Function ReadConfiguration() As Form1
