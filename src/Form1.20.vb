@@ -384,12 +384,20 @@ Partial Public Class Form1
         ' release it afterwards.
         hPort = CreateFile(LPTPORT, GENERIC_WRITE, FILE_SHARE_WRITE, _
                               Nothing, OPEN_EXISTING, 0, 0)
+        ' A port that will not open gets the port error message and nothing is sent.
+        If hPort = -1 Then
+            BinReader.Close()
+            MsgBox("Parallel Port Error" & vbCrLf & "Check printer and connection", MsgBoxStyle.Critical, "Parallel Port Error")
+            SendFilePic.Invoke(New MethodInvoker(AddressOf SendFilePic.Hide))
+            Exit Sub
+        End If
 
         PortHandle = New IntPtr(hPort)
         Dim PrintFile As New FileStream(PortHandle, FileAccess.Write, False)
         Dim LptWriter As New BinaryWriter(CType(PrintFile, Stream))
         account = CInt(SendFilesize / length)
-        SendFilePic.ProgressBar1.Maximum = account
+        ' The progress form is updated and hidden on the UI thread, as in Sending_Serial.
+        SendFilePic.Invoke(New MethodInvoker(Sub() SendFilePic.ProgressBar1.Maximum = account))
 
         ReDim Send(length - 1)
         FileByte = BinReader.ReadBytes(SendFilesize)
@@ -405,7 +413,7 @@ Partial Public Class Form1
                 ' Each chunk is flushed right away, so data reaches the port while a cancel can
                 ' still stop the next chunk.
                 LptWriter.Flush()
-                SendFilePic.ProgressBar1.PerformStep()
+                SendFilePic.Invoke(New MethodInvoker(AddressOf SendFilePic.ProgressBar1.PerformStep))
             Else
                 ReDim Send(BytesLeft - 1)
                 For FileIndex = 0 To BytesLeft - 1
@@ -413,7 +421,7 @@ Partial Public Class Form1
                 Next
                 LptWriter.Write(Send)
                 LptWriter.Flush()
-                SendFilePic.ProgressBar1.PerformStep()
+                SendFilePic.Invoke(New MethodInvoker(AddressOf SendFilePic.ProgressBar1.PerformStep))
             End If
             SendingPosition = SendingPosition + length
             BytesLeft = BytesLeft - length
@@ -421,9 +429,8 @@ Partial Public Class Form1
         LptWriter.Close()
         PrintFile.Close()
         retval = CloseHandle(hPort)
-        SendFilePic.Hide()
-        ' This routine clears send_cancelled itself when it finishes.
-        send_cancelled = False
+        SendFilePic.Invoke(New MethodInvoker(AddressOf SendFilePic.Hide))
+        ' send_cancelled stays set for Send_a_File, which clears it after stopping the remaining files.
     End Sub
 
 
