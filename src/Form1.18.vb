@@ -407,8 +407,10 @@ Partial Public Class Form1
             For idx = cntr - 1 To 0 Step -1
                 ' Any control on this tab whose name starts with "Module" is removed and lowers
                 ' fstextcount, so other controls there must not use that prefix.
+                ' Disposing a label (and the font made for it) also removes it from the tab.
                 If (Mid(Me.ModulesTab.Controls.Item(idx).Name, 1, 6) = "Module") Then
-                    Me.ModulesTab.Controls.Remove(Me.ModulesTab.Controls.Item(idx))
+                    Me.ModulesTab.Controls.Item(idx).Font.Dispose()
+                    Me.ModulesTab.Controls.Item(idx).Dispose()
                     fstextcount = fstextcount - 1
                 End If
 
