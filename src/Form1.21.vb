@@ -374,22 +374,27 @@ Partial Public Class Form1
 		Dim Cnection As OleDb.OleDbConnection = New OleDb.OleDbConnection
 		Cnection.ConnectionString = ConfiguratorString
 		Cnection.Open()
-		Dim Command As OleDb.OleDbCommand = New OleDb.OleDbCommand("Select * from ConfigStrings order by ID", Cnection)
-		Dim reader As OleDb.OleDbDataReader = Command.ExecuteReader(CommandBehavior.SequentialAccess)
-		While reader.Read()
-			' StringData fills from index 0 in ID order and must already hold enough slots.
-			StringData(X).FieldTextIdent = reader("FieldTextIdent")
-			StringData(X).TextToUse = reader("TextToUse")
-			If IsDBNull(reader("TranslatedText")) Then
-				' A null translation becomes an empty string.
-				StringData(X).TranslatedText = ""
-			Else
-				StringData(X).TranslatedText = reader("TranslatedText")
-			End If
-			X = X + 1
-		End While
-		reader.Close()
-		Cnection.Close()
+		Dim reader As OleDb.OleDbDataReader = Nothing
+		' The reader and the connection are closed even when the query or a row fails.
+		Try
+			Dim Command As OleDb.OleDbCommand = New OleDb.OleDbCommand("Select * from ConfigStrings order by ID", Cnection)
+			reader = Command.ExecuteReader(CommandBehavior.SequentialAccess)
+			While reader.Read()
+				' StringData fills from index 0 in ID order and must already hold enough slots.
+				StringData(X).FieldTextIdent = reader("FieldTextIdent")
+				StringData(X).TextToUse = reader("TextToUse")
+				If IsDBNull(reader("TranslatedText")) Then
+					' A null translation becomes an empty string.
+					StringData(X).TranslatedText = ""
+				Else
+					StringData(X).TranslatedText = reader("TranslatedText")
+				End If
+				X = X + 1
+			End While
+		Finally
+			If Not reader Is Nothing Then reader.Close()
+			Cnection.Close()
+		End Try
 		' Trimmed to the rows read. With no rows it becomes empty.
 		ReDim Preserve StringData(X - 1)
 	End Sub
