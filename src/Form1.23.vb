@@ -496,15 +496,20 @@ Partial Public Class Form1
                             End If
                             Dim sKey As RegistryKey = MyInfo.OpenSubKey("DsSpooler")
                             ' The DsSpooler value is what the driver path later compares with
-                            ' "PrintDirect".
-                            InstalledPrinterList(place).printSpooling = CType(sKey.GetValue("printSpooling"), String)
+                            ' "PrintDirect". A printer without that subkey keeps no value.
+                            If Not (sKey Is Nothing) Then
+                                InstalledPrinterList(place).printSpooling = CType(sKey.GetValue("printSpooling"), String)
+                                sKey.Close()
+                            End If
                         End If
                     Next
+                    MyInfo.Close()
                 Next
                 MyReg.Close()
             End If
         Catch ex As Exception
             MsgBox("Error in finding printers." & Chr(13) & Chr(10) & ex.ToString, 0 + 64 + 0)
+            If Not (MyReg Is Nothing) Then MyReg.Close()
         End Try
 
         Try 'Find printer ports assigned to installed printer
@@ -527,6 +532,7 @@ Partial Public Class Form1
                                 InstalledPrinterList(place).IPaddress = CStr(MyInfo.GetValue("IPAddress"))
                                 InstalledPrinterList(place).PortNumber = CInt(MyInfo.GetValue("PortNumber"))
                             End If
+                            MyInfo.Close()
                         Next
                     End If
                 Next
@@ -534,6 +540,7 @@ Partial Public Class Form1
             End If
         Catch ex As Exception
             MsgBox("Error in finding printers." & Chr(13) & Chr(10) & ex.ToString, 0 + 64 + 0)
+            If Not (MyReg Is Nothing) Then MyReg.Close()
         End Try
 
     End Sub
