@@ -176,10 +176,10 @@ Partial Public Class Form1
             If (instance(l).File_Type = "F") Then
                 If (Mid(instance(l).File_Name, 1, 1) = "S") Then
                     If Mid(instance(l).File_Name, 2, 1) <> "Z" Then
-                        mofontid = Val(Mid(instance(l).File_Name, 2, 2))
-                        ' This compares the first digit of the parsed number, so "45" resets to
-                        ' "50" but "07", parsed as 7, does not.
-                        If (Mid(CStr(mofontid), 1, 1) < "5") Then
+                        mofontid = base62_to_integer(Mid(instance(l).File_Name, 2, 1))
+                        ' This compares the ID's first base 62 digit, so "45" and "07" reset to
+                        ' "50", while "A0" lies above "5z".
+                        If (mofontid < 5) Then
 
                             Scaleable_Font_ID = "50"
                         Else

@@ -257,6 +257,8 @@ Public Class ModulesTests
             MyGlobals.Scaleable_Font_ID = "50"
             Program.CallPrivate(main, "ParseModuleData", "MODULE: A" & vbCr & "S61,SIXTY" & vbCr)
             Assert.Equal("62", MyGlobals.Scaleable_Font_ID)
+            Program.CallPrivate(main, "ParseModuleData", "MODULE: A" & vbCr & "SA0,PAST9Z" & vbCr)
+            Assert.Equal("A1", MyGlobals.Scaleable_Font_ID)
             main.Dispose()
         End Using
     End Sub
