@@ -83,7 +83,7 @@ Partial Public Class Form1
 				Do
 					If Mid(HWPorts(M).HWPort, 1, 3) = "COM" Then
 						' A COM port that cannot be opened counts as busy and is not offered.
-						If IsPortAvailable(CType(Mid(HWPorts(M).HWPort, 4, 1), Short)) = False Then
+						If IsPortAvailable(CType(Mid(HWPorts(M).HWPort, 4), Short)) = False Then
 							HWPorts(M).InUse = True
 						End If
 					End If
@@ -180,8 +180,8 @@ Partial Public Class Form1
 
 		commcheck = False
 
-		' The port number is the single character after "COM", so "COM3" gives 3.
-		CommPortNumber = CType(Mid(HostSelectedPort.Text, 4, 1), Integer)
+		' The port number is the whole number after "COM", so "COM3" gives 3 and "COM10" gives 10.
+		CommPortNumber = CType(Mid(HostSelectedPort.Text, 4), Integer)
 
 		' Closed first so the open below does not meet a port this form already holds.
 		m_CommPort.Close()
