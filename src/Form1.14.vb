@@ -516,11 +516,13 @@ Partial Public Class Form1
                                 Case 2
                                     varval = CDec(y) / 100
                             End Select
-                            ' Only the upper bound is clamped here. A value under Minimum makes
-                            ' the Value setter throw, and the Catch below reports it and skips
-                            ' every remaining mnemonic.
+                            ' Both bounds are clamped here. A value outside Minimum..Maximum would
+                            ' make the Value setter throw, and the Catch below would skip every
+                            ' remaining mnemonic.
                             If (varval > pna(counter).Maximum) Then
                                 pna(counter).Value = pna(counter).Maximum
+                            ElseIf (varval < pna(counter).Minimum) Then
+                                pna(counter).Value = pna(counter).Minimum
                             Else
                                 pna(counter).Value = varval
                             End If
@@ -572,6 +574,8 @@ Partial Public Class Form1
                             End Select
                             If (varval > pna(counter).Maximum) Then
                                 pna(counter).Value = pna(counter).Maximum
+                            ElseIf (varval < pna(counter).Minimum) Then
+                                pna(counter).Value = pna(counter).Minimum
                             Else
                                 pna(counter).Value = varval
                             End If
@@ -832,11 +836,11 @@ Partial Public Class Form1
                                     varval = CDec(y) / 100
 
                             End Select
-                            ' As in the other tabs without a lower check, a value under Minimum
-                            ' throws into the Catch.
+                            ' As in the other tabs, a value under Minimum is raised to Minimum.
                             If (varval > pna(counter).Maximum) Then
                                 pna(counter).Value = pna(counter).Maximum
-
+                            ElseIf (varval < pna(counter).Minimum) Then
+                                pna(counter).Value = pna(counter).Minimum
                             Else
                                 pna(counter).Value = varval
                             End If
@@ -908,26 +912,28 @@ Partial Public Class Form1
                                     varval = CDec(y) / 100
                             End Select
                             ' A reported resolution of 0 is replaced with a default taken from the
-                            ' model string. "4203" and "G2" are tested first. "G2" has no third
-                            ' character, and the comparisons below turn that character into a
-                            ' number. Example: "E4304e" has third character "3" and gets 300. If
-                            ' nothing matches, varval stays 0.
+                            ' model string. "4203" and "G2" are tested first. The comparisons below
+                            ' take the model's third character as text, so a letter there or a
+                            ' shorter model matches none of them. Example: "E4304e" has third
+                            ' character "3" and gets 300. If nothing matches, varval stays 0.
                             If (pna(counter).Name = "EC" Or pna(counter).Name = "ER") And varval = 0 Then
                                 If PrinterModel = "4203" Or PrinterModel = "G2" Then
                                     varval = 203
-                                ElseIf Mid$(PrinterModel, 3, 1) = 2 Then
+                                ElseIf Mid$(PrinterModel, 3, 1) = "2" Then
                                     varval = 203
-                                ElseIf Mid$(PrinterModel, 3, 1) = 3 Then
+                                ElseIf Mid$(PrinterModel, 3, 1) = "3" Then
                                     varval = 300
-                                ElseIf Mid$(PrinterModel, 3, 1) = 4 Then
+                                ElseIf Mid$(PrinterModel, 3, 1) = "4" Then
                                     varval = 400
-                                ElseIf Mid$(PrinterModel, 3, 1) = 6 Then
+                                ElseIf Mid$(PrinterModel, 3, 1) = "6" Then
                                     varval = 600
                                 End If
                             End If
 
                             If (varval > pna(counter).Maximum) Then
                                 pna(counter).Value = pna(counter).Maximum
+                            ElseIf (varval < pna(counter).Minimum) Then
+                                pna(counter).Value = pna(counter).Minimum
                             Else
                                 pna(counter).Value = varval
                             End If
