@@ -486,12 +486,13 @@ Partial Public Class Form1
                                         End If
                                     Else
                                         ' For ips in this tab only the label changes. The range is
-                                        ' taken as is and not converted to mm/sec.
+                                        ' taken as is and not converted to mm/sec, so the label
+                                        ' says in/sec in either unit.
                                         If RangesArray(l1).RangesUnits = "ips" Then
                                             If UnitsOfMeasure = "Imperial" Then
                                                 Label1(counter).Text = Label1(counter).Text + " (in/sec)"
                                             ElseIf UnitsOfMeasure = "Metric" Then
-                                                Label1(counter).Text = Label1(counter).Text + " (mm/sec)"
+                                                Label1(counter).Text = Label1(counter).Text + " (in/sec)"
                                             End If
                                         End If
                                         pna(counter).Minimum = RangesArray(l1).MinRange
