@@ -98,7 +98,7 @@ Partial Public Class Form1
     '------------------------- function for handling change in WiFi Security field --------
     Private Sub WiFiSecChange(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim ctrlcntr1, ctrlcntr2 As Short
-        For ctrlcntr1 = 1 To CommTab.Controls.Count - 1
+        For ctrlcntr1 = 0 To CommTab.Controls.Count - 1
             If CommTab.Controls.Item(ctrlcntr1).Name = "WSS" Then   'wifi security dropdown field
                 ' "Disable" must match exactly. The other modes are matched by prefix, and text
                 ' that fits no mode changes nothing.
