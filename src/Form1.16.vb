@@ -74,8 +74,10 @@ Partial Public Class Form1
 					CType(MediaTab.Controls(i), System.Windows.Forms.NumericUpDown).Maximum = CDbl(CType(MediaTab.Controls(i), System.Windows.Forms.NumericUpDown).Maximum) * 25.4
 					' Only this field rounds its value to a whole millimetre. For example, 1.5 in
 					' gives 38.1 mm and is stored as 38. Math.Round with no mode rounds halves to
-					' the nearest even number, so 12.5 becomes 12.
-					CType(MediaTab.Controls(i), System.Windows.Forms.NumericUpDown).Value = System.Math.Round(CDbl(CType(MediaTab.Controls(i), System.Windows.Forms.NumericUpDown).Value) * 25.4)
+					' the nearest even number, so 12.5 becomes 12. A value that would round past
+					' the new Maximum keeps it instead: 2 in at a 2 in maximum stays 50.8. One that
+					' rounds below the Minimum is raised to it when Minimum is set below.
+					CType(MediaTab.Controls(i), System.Windows.Forms.NumericUpDown).Value = System.Math.Min(System.Math.Round(CDbl(CType(MediaTab.Controls(i), System.Windows.Forms.NumericUpDown).Value) * 25.4), CDbl(CType(MediaTab.Controls(i), System.Windows.Forms.NumericUpDown).Maximum))
 					CType(MediaTab.Controls(i), System.Windows.Forms.NumericUpDown).Minimum = CDbl(CType(MediaTab.Controls(i), System.Windows.Forms.NumericUpDown).Minimum) * 25.4
 					CType(MediaTab.Controls(i), System.Windows.Forms.NumericUpDown).DecimalPlaces = CType(MediaTab.Controls(i), System.Windows.Forms.NumericUpDown).DecimalPlaces - 1
 					CType(MediaTab.Controls(i), System.Windows.Forms.NumericUpDown).Increment = CDec(0.1)
@@ -313,13 +315,14 @@ Partial Public Class Form1
 				
 				If Configuration.Controls(i).Name = "FHD" Then
 					
-					' The value is saved because the next line lowers Maximum first, which can
-					' clamp Value to the new Maximum. The saved millimetre figure is then divided
+					' The value is saved because lowering Maximum can clamp Value to the new
+					' Maximum. Minimum is lowered first, as for CL, so the new Maximum never falls
+					' below the old millimetre Minimum. The saved millimetre figure is then divided
 					' and written back without rounding.
 					StartingNumber = CDbl(CType(Configuration.Controls(i), System.Windows.Forms.NumericUpDown).Value)
+					CType(Configuration.Controls(i), System.Windows.Forms.NumericUpDown).Minimum = CDbl(CType(Configuration.Controls(i), System.Windows.Forms.NumericUpDown).Minimum) / 25.4
 					CType(Configuration.Controls(i), System.Windows.Forms.NumericUpDown).Maximum = CDbl(CType(Configuration.Controls(i), System.Windows.Forms.NumericUpDown).Maximum) / 25.4
 					CType(Configuration.Controls(i), System.Windows.Forms.NumericUpDown).Value = StartingNumber / 25.4
-					CType(Configuration.Controls(i), System.Windows.Forms.NumericUpDown).Minimum = CDbl(CType(Configuration.Controls(i), System.Windows.Forms.NumericUpDown).Minimum) / 25.4
 					CType(Configuration.Controls(i), System.Windows.Forms.NumericUpDown).DecimalPlaces = CType(Configuration.Controls(i), System.Windows.Forms.NumericUpDown).DecimalPlaces + 1
 					CType(Configuration.Controls(i), System.Windows.Forms.NumericUpDown).Increment = CDec(0.01)
 					Configuration.Controls(i - 1).Text = Mid(Configuration.Controls(i - 1).Text, 1, Len(Configuration.Controls(i - 1).Text) - 4) & "(in)"
