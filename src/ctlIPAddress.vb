@@ -38,8 +38,10 @@ Public Class ctlIPAddress
             Dim aName As String = CType(sender, TextBox).Name
 
             ' Field names are matched as strings here, so renaming txtField3 breaks the last-field
-            ' checks. TAB moves to the next field only because TabIndex runs 0 to 3.
+            ' checks. TAB moves to the next field only because TabIndex runs 0 to 3. The dot itself
+            ' never lands in a field.
             If aName <> "txtField3" Then
+                e.Handled = True
                 System.Windows.Forms.SendKeys.Send("{TAB}")
             Else
                 e.Handled = True
@@ -155,13 +157,14 @@ Public Class ctlIPAddress
     End Sub
     Public Overloads Sub SetAddress(ByVal address As String)
         Dim aryFields(3) As String
-        ' With a limit of 4, any text after the third dot stays in the fourth part.
+        ' With a limit of 4, any text after the third dot stays in the fourth part, which a dot
+        ' then marks as bad data.
         aryFields = address.Split(New Char() {"."c}, 4)
 
         ' Fields are set in order. If a later field throws, the fields before it keep their new
         ' values.
         For i As Integer = 0 To 3
-            If IsNumeric(aryFields(i)) Then
+            If IsNumeric(aryFields(i)) And InStr(aryFields(i), ".") = 0 Then
                 Dim intField As Integer = CInt(aryFields(i))
 
                 ' This uses the same per-field ranges as the Validating handlers, so a value that
