@@ -114,7 +114,7 @@ Module MyGlobals
             hFile.Close()
         End Function
 
-        Public Shared Function SendStringToPrinter(ByVal szPrinterName As String, ByVal szString As String)
+        Public Shared Function SendStringToPrinter(ByVal szPrinterName As String, ByVal szString As String) As Boolean
             Dim pBytes As IntPtr
             Dim dwCount As Int32
 
@@ -124,7 +124,7 @@ Module MyGlobals
             ' the string to ANSI text.
             pBytes = Marshal.StringToCoTaskMemAnsi(szString)
             ' Send the converted ANSI string to the printer.
-            SendBytesToPrinter(szPrinterName, _
+            SendStringToPrinter = SendBytesToPrinter(szPrinterName, _
                                     pBytes, dwCount)
             ' The ANSI copy is freed only after SendBytesToPrinter has returned, because the send
             ' is synchronous.
@@ -162,6 +162,7 @@ Module MyGlobals
                 If Mode = False Then
                     Error_Code = Marshal.GetLastWin32Error()
                     MsgBox("Unable to StartDocPrinter. Error # " & CType(Error_Code, String), MsgBoxStyle.Critical, Nothing)
+                    bSuccess = False
                 Else
                     ' The read channel is opened on SelectedPrinterPort, not on szPrinterName.
                     ' This happens only after the write channel has opened and its document has
@@ -266,7 +267,7 @@ Module MyGlobals
             Bytes_Read = 0
 
             ' Determine if the Handle is Null
-            If wPrinter.Equals(System.IntPtr.Zero) Then
+            If rPrinter.Equals(System.IntPtr.Zero) Then
                 MsgBox("Unable to find an open Read Channel.", MsgBoxStyle.Critical, Nothing)
                 MsgBox("Read handle is Null, so read aborted.", MsgBoxStyle.Critical, Nothing)
                 Return 0
@@ -415,20 +416,19 @@ Module MyGlobals
         Dim hPort As Short
         Dim handled As IntPtr
         Dim fils As System.IO.FileStream
-
-        hPort = CreateFile(LPTPORT, GENERIC_WRITE, FILE_SHARE_WRITE, atts, OPEN_EXISTING, 0, 0)
-
-        handled = CType(hPort, System.IntPtr)
-
-        ' ownsHandle is False, so closing the stream leaves the port handle open. CloseHandle
-        ' below releases it.
-        fils = New System.IO.FileStream(handled, System.IO.FileAccess.Write, False)
-
-        Dim sw As System.IO.StreamWriter = New System.IO.StreamWriter(fils)
-        Dim kind As String
-        kind = sw.Encoding.ToString()
         Try
+            hPort = CreateFile(LPTPORT, GENERIC_WRITE, FILE_SHARE_WRITE, atts, OPEN_EXISTING, 0, 0)
 
+            handled = CType(hPort, System.IntPtr)
+
+            ' ownsHandle is False, so closing the stream leaves the port handle open. CloseHandle
+            ' below releases it. An invalid handle makes this constructor throw, and the Catch below
+            ' reports the port error.
+            fils = New System.IO.FileStream(handled, System.IO.FileAccess.Write, False)
+
+            Dim sw As System.IO.StreamWriter = New System.IO.StreamWriter(fils)
+            Dim kind As String
+            kind = sw.Encoding.ToString()
             With sw
                 .AutoFlush = False
                 ' WriteLine appends a CR LF after the data. The StreamWriter was created without
@@ -443,7 +443,7 @@ Module MyGlobals
             ' a second time. Finally still runs after Exit Sub.
             hPort = -1
             Exit Sub
-        Catch ex As System.IO.IOException
+        Catch ex As Exception
             MsgBox("Parallel Port Error" & vbCrLf & "Check printer and connection", MsgBoxStyle.Critical, "Parallel Port Error")
         Finally
             If (hPort <> -1) Then
