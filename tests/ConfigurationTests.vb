@@ -387,8 +387,107 @@ Public Class ConfigurationTests
                 Assert.Equal(New String() {"Invalid character"}, answers.Messages.ToArray())
             End Using
             Assert.Equal("ABCD", ws1.Text)
+
+            ' The security list is followed wherever it stands on the tab, first place included.
+            main.CommTab.Controls.SetChildIndex(wss, 0)
+            wss.SelectedItem = "WPA-LEAP"
+            Assert.False(ws1.Enabled)
+            Assert.True(main.CommTab.Controls("WSU").Enabled)
             main.Dispose()
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub ReadingsBelowTheirRangeShowTheMinimumAndTheRestIsBuilt()
+        ' A label width under the 0.25 in minimum.
+        Dim saved As String = TempFile("narrow.cfg")
+        File.WriteAllText(saved, SavedN4208.Replace("LW400;", "LW010;"))
+        Dim main As Form1
+        Using answers As New Answers("OK")
+            main = Program.Start()
+        End Using
+        Assert.Empty(OpenFile(main, saved))
+        Assert.Equal(0.25D, Num(main.MediaTab, "LW").Value)
+        Assert.Equal(10D, Num(main.PrintTab, "HT").Value)
+        Assert.Equal("PRINTER01", main.CommTab.Controls("NTN").Text)
+        File.Delete(saved)
+
+        ' Resolutions read as 0 take the model's default, or the minimum when its third character is a letter.
+        Dim rows() As String = {"EC", "ER"}
+        For i As Integer = 0 To 1
+            main.MnemonicData(i) = New Form1.Mnemonics With {.MnemonicKey = i + 1, .Mnemonic = rows(i), .MnemonicName = "Resolution " & rows(i),
+                                                             .ConfigArea = "Configuration", .ControlType = "Scroll"}
+            main.RangesArray(i) = New Form1.Ranges With {.RangesKey = i + 1, .MinRange = 100, .MaxRange = 600, .StepRange = 1, .DecimalPlaces = 0, .RangesUnits = "dpi"}
+        Next
+        main.mnemonic_count = 2
+        main.ranges_count = 2
+        main.minColDPI = 150 : main.maxColDPI = 250 : main.minRowDPI = 150 : main.maxRowDPI = 250
+        main.PtrResponseString = "KcEC0;ER0;" & vbCr
+        Program.CallPrivate(main, "ParseConfigQueryRegExp", main.PtrResponseString)
+        For Each model As String In {"MCLASS", "N4208"}
+            main.PrinterModel = model
+            Using answers As New Answers()
+                Program.CallPrivate(main, "CreateControls")
+                Assert.Empty(answers.Messages)
+            End Using
+            Assert.Equal(If(model = "N4208", 203D, 150D), Num(main.Configuration, "EC").Value)
+            Assert.Equal(If(model = "N4208", 203D, 150D), Num(main.Configuration, "ER").Value)
+        Next
+        main.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub UnitSwitchKeepsEachValueWithinItsNewLimits()
+        Dim main As Form1
+        Using answers As New Answers("OK")
+            main = Program.Start()
+        End Using
+        Dim umField As FieldInfo = GetType(Form1).GetField("currentUM", BindingFlags.NonPublic Or BindingFlags.Instance)
+
+        ' Roll length at its 2 in maximum and at its 0.25 in minimum: whole millimetres, within the limits.
+        main.MediaTab.Controls.Add(New Label With {.Text = "Roll Length (in)"})
+        Dim rl As New NumericUpDown With {.Name = "RL", .DecimalPlaces = 2, .Minimum = 0.25D, .Maximum = 2, .Value = 2}
+        main.MediaTab.Controls.Add(rl)
+        umField.SetValue(main, "Imperial")
+        Program.CallPrivate(main, "UnitOfMeasure_Change", Nothing, EventArgs.Empty)
+        Assert.Equal(50.8D, rl.Value)
+        Assert.Equal(50.8D, rl.Maximum)
+        Assert.Equal("Roll Length (mm)", Caption(main.MediaTab, "RL"))
+        Program.CallPrivate(main, "UnitOfMeasure_Change", Nothing, EventArgs.Empty)
+        Assert.Equal(2D, rl.Value)
+        rl.Value = 0.25D
+        Program.CallPrivate(main, "UnitOfMeasure_Change", Nothing, EventArgs.Empty)
+        Assert.Equal(6.35D, rl.Value)
+
+        ' A head range of 12.7 to 254 mm goes back to 0.5 to 10 in.
+        main.Configuration.Controls.Add(New Label With {.Text = "Head Width (mm)"})
+        Dim fhd As New NumericUpDown With {.Name = "FHD", .DecimalPlaces = 1, .Maximum = 254, .Minimum = 12.7D, .Value = 100}
+        main.Configuration.Controls.Add(fhd)
+        umField.SetValue(main, "Metric")
+        Program.CallPrivate(main, "UnitOfMeasure_Change", Nothing, EventArgs.Empty)
+        Assert.Equal(0.5D, fhd.Minimum)
+        Assert.Equal(10D, fhd.Maximum)
+        Assert.Equal(3.94D, Math.Round(fhd.Value, 2))
+        Assert.Equal("Head Width (in)", Caption(main.Configuration, "FHD"))
+        main.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub AddressFieldsKeepDotsOut()
+        Dim main As Form1
+        Using answers As New Answers("OK")
+            main = Program.Start()
+        End Using
+        Dim ip As New ctlIPAddress()
+        main.CommTab.Controls.Add(ip)
+        For Each name As String In {"txtField0", "txtField1", "txtField2", "txtField3"}
+            Dim field As TextBox = CType(GetType(ctlIPAddress).GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(ip), TextBox)
+            Dim key As New KeyPressEventArgs("."c)
+            Program.CallPrivate(ip, "txtField_KeyPress", field, key)
+            Application.DoEvents()
+            Assert.True(key.Handled, name)
+        Next
+        main.Dispose()
     End Sub
 
 End Class
