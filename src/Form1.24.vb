@@ -207,9 +207,10 @@ Partial Public Class Form1
             Dim RangeInUse As Short = RangeArray.Length
             If RangeInUse > 0 Then Me.OwnedForms(0).Close()
             Me.AddOwnedForm(ChildPrintheadData) 'add form
-            ' A reply with fewer than ten semicolon-separated fields throws here, outside any Try.
-            ' Split replaces the array, so the size declared for Temp has no effect.
+            ' Split replaces the array, so the size declared for Temp has no effect. A reply with
+            ' fewer than ten semicolon-separated fields is padded, so the fields it lacks show empty.
             Temp = PtrResponseString.Split(";") 'get all report data, delimited by semicolons
+            If Temp.Length < 10 Then ReDim Preserve Temp(9)
             ' Mid(..., 3) drops the first two characters of each field. For example, a field
             ' "XY1234" shows as "1234".
             ChildPrintheadData.PrintheadSN.Text = Mid(Temp(0), 3)
@@ -327,9 +328,10 @@ Partial Public Class Form1
             ' The raw reply is kept in PHInfo before it is split, so the unparsed text stays
             ' available after the form is filled.
             PHInfo = PtrResponseString
-            ' The engineering report needs at least 43 fields, since indexes up to 42 are read.
-            ' Fields 31 and 35 are not shown.
+            ' Indexes up to 42 are read, so a report of fewer than 43 fields is padded and the fields
+            ' it lacks show empty. Fields 31 and 35 are not shown.
             Temp = PtrResponseString.Split(";") 'get all report data, delimited by semicolons
+            If Temp.Length < 43 Then ReDim Preserve Temp(42)
             ChildPrintheadData.lblRN.Text = Mid(Temp(0), 3)
             ChildPrintheadData.lblMN.Text = Mid(Temp(1), 3)
             ChildPrintheadData.lblTI.Text = Mid(Temp(2), 3)

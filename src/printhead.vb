@@ -209,11 +209,12 @@ Public Class printhead
             'Print out the read data here.
             PHInfo = PtrResponseString
             ' The reply is a semicolon-separated list. Each field carries a two-character prefix
-            ' that Mid(..., 3) drops; for example, a field "XY125" shows as "125". At least 43
-            ' fields are needed, or indexing into items throws. Fields 31 and 35 are read but not
-            ' shown. OpenPrintheadFile uses the same positions because a saved file holds this
-            ' reply unchanged, so a change here must be made there too.
+            ' that Mid(..., 3) drops; for example, a field "XY125" shows as "125". A reply of fewer
+            ' than 43 fields is padded, so the fields it lacks show empty. Fields 31 and 35 are read
+            ' but not shown. OpenPrintheadFile uses the same positions because a saved file holds
+            ' this reply unchanged, so a change here must be made there too.
             items = PtrResponseString.Split(";")
+            If items.Length < 43 Then ReDim Preserve items(42)
             lblRN.Text = Mid(items(0), 3)
             lblMN.Text = Mid(items(1), 3)
             lblTI.Text = Mid(items(2), 3)
@@ -580,9 +581,10 @@ Public Class printhead
 
         PHInfo = PHData
         ' The file holds the raw reply written by SaveConfigFile, so it is parsed with the same
-        ' field positions as refreshdata. A file with fewer than 43 fields makes the indexing
-        ' throw, and nothing here catches it.
+        ' field positions as refreshdata. A file with fewer than 43 fields is padded, so the fields
+        ' it lacks show empty.
         items = PHData.Split(";")
+        If items.Length < 43 Then ReDim Preserve items(42)
 
         lblRN.Text = Mid(items(0), 3)
         lblMN.Text = Mid(items(1), 3)

@@ -64,6 +64,15 @@ Public Class PrintheadTests
         End Using
         Assert.Equal("18500", reopened.lblLI.Text)
         Assert.Equal("H203-11-04471", reopened.lblTI.Text)
+        ' A file that holds only the first fields fills those and leaves the rest empty.
+        Dim cut As String = Path.Combine(Path.GetTempPath(), "PrintheadTestsCut.phd")
+        IO.File.WriteAllText(cut, "RN3;MNN4208;TIH203-11-04471;")
+        Using answers As New Answers(cut)
+            reopened.Button3.PerformClick()
+        End Using
+        IO.File.Delete(cut)
+        Assert.Equal("N4208", reopened.lblMN.Text)
+        Assert.Equal("", reopened.lblLI.Text)
         main.Dispose()
         IO.File.Delete(file)
     End Sub
@@ -93,6 +102,56 @@ Public Class PrintheadTests
             Assert.Contains("KcPF1A2B3C;", log)
             Assert.Equal("feature unlock code refused", log.Last())
             wizard.Dispose()
+            main.Dispose()
+        End Using
+    End Sub
+
+    ' A printer that answers each query with only the first fields of the report, as a reply cut short by the wait.
+    Private Shared Function ShortReplies() As Net.Sockets.TcpListener
+        Dim listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        listener.Start()
+        Dim t As New Threading.Thread(Sub()
+                                          Try
+                                              Do
+                                                  Using client As Net.Sockets.TcpClient = listener.AcceptTcpClient()
+                                                      Dim line As Net.Sockets.NetworkStream = client.GetStream()
+                                                      Dim buf(4095) As Byte
+                                                      Dim query As String = Text.Encoding.ASCII.GetString(buf, 0, line.Read(buf, 0, buf.Length))
+                                                      Dim reply As Byte() = Text.Encoding.ASCII.GetBytes(If(query.Contains("KcQQP;"), "HSH203-11-04471;PSN4208-05-00123;", "RN3;MNN4208;TIH203-11-04471;PSN4208-05-00123;"))
+                                                      line.Write(reply, 0, reply.Length)
+                                                      Do While line.Read(buf, 0, buf.Length) > 0
+                                                      Loop
+                                                  End Using
+                                              Loop
+                                          Catch ex As Exception
+                                          End Try
+                                      End Sub) With {.IsBackground = True}
+        t.Start()
+        Environment.SetEnvironmentVariable("CONFIGDB_COM1", CStr(CType(listener.LocalEndpoint, Net.IPEndPoint).Port))
+        Return listener
+    End Function
+
+    ' Short replies fill the fields they hold on the summary and on the engineering form; the rest stay empty.
+    <Fact>
+    Public Sub ShortRepliesFillTheFieldsTheyHold()
+        Using printer As New StandIn()
+            Dim main As Form1 = Program.Start()
+            Program.ClickToolbar(main, 0)
+            Dim listener As Net.Sockets.TcpListener = ShortReplies()
+            Program.ClickToolbar(main, 5)
+            Dim summary As LimitedPHData = main.OwnedForms.OfType(Of LimitedPHData)().Single()
+            Assert.Equal("N4208-05-00123", summary.PrinterSN.Text)
+            Assert.Equal("", summary.NumberOfInches.Text)
+            Program.CallPrivate(main, "EngPrintheadData")
+            Dim report As printhead = main.OwnedForms.OfType(Of printhead)().Single()
+            Assert.Equal("N4208-05-00123", report.lblPS.Text)
+            Assert.Equal("", report.lblAT.Text)
+            AltShiftD(main, 130, 52)
+            Dim form As printhead = main.OwnedForms.OfType(Of printhead)().Single()
+            form.PHRefresh.PerformClick()
+            Assert.Equal("H203-11-04471", form.lblTI.Text)
+            Assert.Equal("", form.lblLI.Text)
+            listener.Stop()
             main.Dispose()
         End Using
     End Sub
