@@ -150,6 +150,7 @@ Partial Public Class Form1
             If Mid(HostSelectedPort.Text, 1, 3) = "COM" Then
                 Try
                     StatusBar1.Panels(0).Text = "Getting printhead information from serial port"
+                    PtrResponseString = ""
                     QueryPrinterS(query_string, 500)
                     If PtrResponseString <> "" Then
                         StatusBar1.Panels(0).Text = "Completed querying printhead on serial port"
@@ -269,6 +270,7 @@ Partial Public Class Form1
             If Mid(HostSelectedPort.Text, 1, 3) = "COM" Then
                 Try
                     StatusBar1.Panels(0).Text = "Getting printhead information from serial port"
+                    PtrResponseString = ""
                     QueryPrinterS(query_string, 500)
                     If PtrResponseString <> "" Then
                         StatusBar1.Panels(0).Text = "Completed querying printhead on serial port"

@@ -416,6 +416,9 @@ Public Class printhead
     End Sub
 
     Private Sub QueryPrinterS(ByVal QueryCommand As String, ByVal data_delay As Integer)
+        ' Cleared so that, when no tick runs within the wait, the callers' empty checks do not take
+        ' the previous reply for this one.
+        PtrResponseString = ""
 
         'Close the Comm Port in case it is already open
         m_CommPort.Close()
