@@ -721,7 +721,7 @@ Public Class printhead
         'OpenPrinter()
         ' opens the printer and returns the printer's object handle
         Public Declare Unicode Function OpenPrinter Lib "winspool.Drv" Alias "OpenPrinterW" ( _
-        ByVal src As String, ByRef hPrinter As System.IntPtr, ByVal pd As Long) As Boolean
+        ByVal src As String, ByRef hPrinter As System.IntPtr, ByVal pd As IntPtr) As Boolean
 
         'ClosePrinter()
         ' closes the printer's object handle
