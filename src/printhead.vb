@@ -355,10 +355,10 @@ Public Class printhead
                 If buffer Is Nothing Then
                     Exit Try
                 End If
-                ' For example, 10 bytes read gives UBound 9 and max 8, so bytes 0 through 8 are
-                ' appended. An empty array gives max -2 and the loop does not run. i and max are
+                ' For example, 10 bytes read gives UBound 9 and max 9, so bytes 0 through 9 are
+                ' appended. An empty array gives max -1 and the loop does not run. i and max are
                 ' Short, so the 3500-byte read stays well inside their 32767 limit.
-                max = UBound(buffer, 1) - 1
+                max = UBound(buffer, 1)
 
                 For i = 0 To max
                     PtrResponseString = PtrResponseString & Chr(buffer(CInt(i)))
