@@ -1029,7 +1029,7 @@ Public Class printhead
             Dim dwCount As Int32 = 0    ' The number of bytes to be received from ReadPrinter().
             ' First check to see if a print handle is open
 
-            If wPrinter.Equals(System.IntPtr.Zero) Then
+            If rPrinter.Equals(System.IntPtr.Zero) Then
                 MsgBox("Unable to find an open Read Channel.", 16)
                 MsgBox("Read handle is Null, so read aborted.", 16)
                 Exit Function
