@@ -511,6 +511,7 @@ Partial Public Class Form1
         ' PtrResponseString empty, and callers treat that as a communication error.
         PtrResponseString = ReadStringFromPrinter() 'read data from printer
         RawPrinterHelper.Close_Printer()
+        Marshal.FreeHGlobal(pUnmanagedBytes)
     End Sub
     Private Sub HostControlCodes_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles HostControlCodes.SelectedIndexChanged
         SelectControlCodes(HostControlCodes.SelectedIndex)

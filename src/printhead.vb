@@ -657,6 +657,7 @@ Public Class printhead
         PtrResponseString = ReadStringFromPrinter()
 
         RawPrinterHelper.Close_Printer()
+        Marshal.FreeHGlobal(pBytes)
 
     End Sub
 
