@@ -27,6 +27,7 @@ Public Class LimitedPHData
     Private Sub CaptureScreen()
         Dim myGraphics As Graphics = Me.CreateGraphics
         Dim s As Size = Me.Size
+        If Not memoryImage Is Nothing Then memoryImage.Dispose()
         memoryImage = New Bitmap(s.Width, s.Height, myGraphics)
         Dim memoryGraphics As Graphics = Graphics.FromImage(memoryImage)
         Dim dc1 As IntPtr = myGraphics.GetHdc
@@ -37,6 +38,8 @@ Public Class LimitedPHData
         ' Each device context is released before its Graphics object is used again.
         myGraphics.ReleaseHdc(dc1)
         memoryGraphics.ReleaseHdc(dc2)
+        memoryGraphics.Dispose()
+        myGraphics.Dispose()
     End Sub
 
     Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage

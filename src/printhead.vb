@@ -66,6 +66,7 @@ Public Class printhead
         ' too.
         Dim myGraphics As System.Drawing.Graphics = Me.CreateGraphics()
         Dim s As System.Drawing.Size = Me.Size
+        If Not memoryImage Is Nothing Then memoryImage.Dispose()
         memoryImage = New Bitmap(s.Width, s.Height, myGraphics)
         Dim memoryGraphics As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(memoryImage)
 
@@ -81,6 +82,8 @@ Public Class printhead
         ' Both device contexts are released before either Graphics is used again. A Graphics whose
         ' HDC is still held raises an error when drawn on.
         memoryGraphics.ReleaseHdc(dc2)
+        memoryGraphics.Dispose()
+        myGraphics.Dispose()
 
     End Sub
 
