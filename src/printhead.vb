@@ -66,6 +66,7 @@ Public Class printhead
         ' too.
         Dim myGraphics As System.Drawing.Graphics = Me.CreateGraphics()
         Dim s As System.Drawing.Size = Me.Size
+        If Not memoryImage Is Nothing Then memoryImage.Dispose()
         memoryImage = New Bitmap(s.Width, s.Height, myGraphics)
         Dim memoryGraphics As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(memoryImage)
 
@@ -81,6 +82,8 @@ Public Class printhead
         ' Both device contexts are released before either Graphics is used again. A Graphics whose
         ' HDC is still held raises an error when drawn on.
         memoryGraphics.ReleaseHdc(dc2)
+        memoryGraphics.Dispose()
+        myGraphics.Dispose()
 
     End Sub
 
@@ -209,11 +212,12 @@ Public Class printhead
             'Print out the read data here.
             PHInfo = PtrResponseString
             ' The reply is a semicolon-separated list. Each field carries a two-character prefix
-            ' that Mid(..., 3) drops; for example, a field "XY125" shows as "125". At least 43
-            ' fields are needed, or indexing into items throws. Fields 31 and 35 are read but not
-            ' shown. OpenPrintheadFile uses the same positions because a saved file holds this
-            ' reply unchanged, so a change here must be made there too.
+            ' that Mid(..., 3) drops; for example, a field "XY125" shows as "125". A reply of fewer
+            ' than 43 fields is padded, so the fields it lacks show empty. Fields 31 and 35 are read
+            ' but not shown. OpenPrintheadFile uses the same positions because a saved file holds
+            ' this reply unchanged, so a change here must be made there too.
             items = PtrResponseString.Split(";")
+            If items.Length < 43 Then ReDim Preserve items(42)
             lblRN.Text = Mid(items(0), 3)
             lblMN.Text = Mid(items(1), 3)
             lblTI.Text = Mid(items(2), 3)
@@ -354,10 +358,10 @@ Public Class printhead
                 If buffer Is Nothing Then
                     Exit Try
                 End If
-                ' For example, 10 bytes read gives UBound 9 and max 8, so bytes 0 through 8 are
-                ' appended. An empty array gives max -2 and the loop does not run. i and max are
+                ' For example, 10 bytes read gives UBound 9 and max 9, so bytes 0 through 9 are
+                ' appended. An empty array gives max -1 and the loop does not run. i and max are
                 ' Short, so the 3500-byte read stays well inside their 32767 limit.
-                max = UBound(buffer, 1) - 1
+                max = UBound(buffer, 1)
 
                 For i = 0 To max
                     PtrResponseString = PtrResponseString & Chr(buffer(CInt(i)))
@@ -415,6 +419,9 @@ Public Class printhead
     End Sub
 
     Private Sub QueryPrinterS(ByVal QueryCommand As String, ByVal data_delay As Integer)
+        ' Cleared so that, when no tick runs within the wait, the callers' empty checks do not take
+        ' the previous reply for this one.
+        PtrResponseString = ""
 
         'Close the Comm Port in case it is already open
         m_CommPort.Close()
@@ -580,9 +587,10 @@ Public Class printhead
 
         PHInfo = PHData
         ' The file holds the raw reply written by SaveConfigFile, so it is parsed with the same
-        ' field positions as refreshdata. A file with fewer than 43 fields makes the indexing
-        ' throw, and nothing here catches it.
+        ' field positions as refreshdata. A file with fewer than 43 fields is padded, so the fields
+        ' it lacks show empty.
         items = PHData.Split(";")
+        If items.Length < 43 Then ReDim Preserve items(42)
 
         lblRN.Text = Mid(items(0), 3)
         lblMN.Text = Mid(items(1), 3)
@@ -652,6 +660,7 @@ Public Class printhead
         PtrResponseString = ReadStringFromPrinter()
 
         RawPrinterHelper.Close_Printer()
+        Marshal.FreeHGlobal(pBytes)
 
     End Sub
 
@@ -716,7 +725,7 @@ Public Class printhead
         'OpenPrinter()
         ' opens the printer and returns the printer's object handle
         Public Declare Unicode Function OpenPrinter Lib "winspool.Drv" Alias "OpenPrinterW" ( _
-        ByVal src As String, ByRef hPrinter As System.IntPtr, ByVal pd As Long) As Boolean
+        ByVal src As String, ByRef hPrinter As System.IntPtr, ByVal pd As IntPtr) As Boolean
 
         'ClosePrinter()
         ' closes the printer's object handle
@@ -1024,7 +1033,7 @@ Public Class printhead
             Dim dwCount As Int32 = 0    ' The number of bytes to be received from ReadPrinter().
             ' First check to see if a print handle is open
 
-            If wPrinter.Equals(System.IntPtr.Zero) Then
+            If rPrinter.Equals(System.IntPtr.Zero) Then
                 MsgBox("Unable to find an open Read Channel.", 16)
                 MsgBox("Read handle is Null, so read aborted.", 16)
                 Exit Function
