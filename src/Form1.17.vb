@@ -482,10 +482,10 @@ Partial Public Class Form1
 
         ' SaveConfigFile writes one byte per character through Asc, in the ANSI code page, so the
         ' file is read back in the same code page.
-        file = New StreamReader(FileToOpen, System.Text.Encoding.GetEncoding(System.Globalization.CultureInfo.CurrentCulture.TextInfo.ANSICodePage))
+        retval = System.Globalization.CultureInfo.CurrentCulture.TextInfo.ANSICodePage
+        file = New StreamReader(FileToOpen, System.Text.Encoding.GetEncoding(retval))
 
         InvalidFile = False
-        retval = System.Globalization.CultureInfo.CurrentCulture.TextInfo.ANSICodePage
 
         ' Five slots are allocated but only the first four are used, as PrinterLanguagesCount
         ' says.
