@@ -3,7 +3,7 @@ Imports System.Runtime.InteropServices
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-#Region " Windows Form Designer generated code "
+#Region " Create Controls "
 
     ''' <summary>
     ''' Rebuilds every generated editor from the mnemonic table and the printer's response string.

@@ -9,10 +9,6 @@ Imports System.Threading
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-#Region " Windows Form Designer generated code "
-
-#End Region
-
 #Region " File Manager "
     Private Sub delete_file()
         Dim msg As String

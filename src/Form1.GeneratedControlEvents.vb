@@ -1,9 +1,6 @@
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-#Region " Windows Form Designer generated code "
-#End Region
-
     '-------------------function to set the increment value on slew speed control ----------
     Private Sub SlewSpeed_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
         currentvalue = CType(sender, NumericUpDown).Value   'find the new value

@@ -1,4 +1,3 @@
-Imports Microsoft.VisualBasic.Compatibility
 Imports System.Text
 
 Partial Public Class Form1

@@ -1,17 +1,10 @@
 Imports System.IO.Ports
-Imports Microsoft.VisualBasic.Compatibility
 Imports System.Threading
 Imports System.IO
 
 
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
-
-#Region "Declarations"
-
-
-#End Region
-
 
 #Region "Object and event handling"
 

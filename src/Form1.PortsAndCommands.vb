@@ -4,10 +4,6 @@ Imports System.Drawing.Printing
 Partial Public Class Form1
 	Inherits System.Windows.Forms.Form
 
-#Region " Windows Form Designer generated code "
-
-#End Region
-
 	Function CheckPorts()
 		Dim K As Integer, J As Integer, M As Integer
 		Dim ActualPort As String

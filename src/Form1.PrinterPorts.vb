@@ -10,10 +10,6 @@ Imports Microsoft.Win32
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-#Region " Windows Form Designer generated code "
-
-#End Region
-
     ''' <summary>
     ''' Returns PtrResponseString. A driver or a send-only parallel port gives no reply, so
     ''' "Unidirectional" is returned, and QuickCal_Click treats that as a finished run. If no driver
@@ -22,7 +18,6 @@ Partial Public Class Form1
     ''' </summary>
     Private Function Interogate_Printer(ByVal print_query As String, ByVal query_delay As Integer)
 
-        Dim rtnVal As String
         ' A selected driver takes priority over whatever port text is shown.
         If Not SelectedPrinterDriver = "" Then
             SendDataToDriver(print_query)
@@ -71,11 +66,9 @@ Partial Public Class Form1
 
     Private Sub QuickCal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles QuickCal.Click
 
-        Dim rtnVal As Integer
         Dim PresentPrinterStatus As String
         Dim response As Integer
         Dim send_string As String
-        Dim lng_Interval As Integer
         Dim Style As MsgBoxStyle = MsgBoxStyle.OKOnly
         Dim Title As String
 
@@ -196,7 +189,6 @@ Partial Public Class Form1
         Dim printerDlg As New PrintDialog()
         Dim response As String
         Dim thisDefault As String
-        Dim thisPort As String
         Dim itemIndex As Integer
         Dim thisSelected As ListView.SelectedListViewItemCollection = PrinterListview.SelectedItems
         For Each lvi In thisSelected
@@ -233,8 +225,6 @@ Partial Public Class Form1
         Dim TotalElements As Integer
         Dim Ismirovan As Boolean = True
         Dim thisPrinter As String 'get this from listview click
-        Dim PtrportNbr As String
-        Dim PortNbr As String
         ' Serial ports fill this first, then parallel ports, 61 slots in total. Because of that
         ' order, a serial port's index here matches its index in SerialPortsList.
         Dim TotalPorts(60) As String
@@ -471,7 +461,6 @@ Partial Public Class Form1
 
         Dim MyReg As RegistryKey
         Dim MyInfo As RegistryKey
-        Dim printSpool As String
         Dim NameVal As Array
         Try
             keyName = "System\\CurrentControlSet\\Control\\Print\\Printers"

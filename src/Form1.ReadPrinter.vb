@@ -13,7 +13,6 @@ Partial Public Class Form1
     ''' database and build the editing controls.
     ''' </summary>
     Private Sub GetDataFromPrinter()
-        Dim selbit As Int32
         ' Every command is framed the same way, starting with STX and ending with DMXCR.
         Dim VerQueryString As String = STX & "v" & DMXCR
         Dim ConfigLabelQueryString As String
@@ -415,13 +414,6 @@ Partial Public Class Form1
         Cursor = Cursors.Arrow
     End Sub
 
-
-#End Region
-#Region "Main Form Code"
-#End Region
-
-
-#Region "Windows Access"
 
 #End Region
 End Class

@@ -1,6 +1,5 @@
 Option Strict Off
 Option Explicit On
-Imports Microsoft.VisualBasic.Compatibility
 Imports Microsoft.VisualBasic
 Partial Public Class Form1
 	Inherits System.Windows.Forms.Form

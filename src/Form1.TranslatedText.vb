@@ -1,5 +1,3 @@
-Imports Scripting
-
 Imports System
 Imports System.IO
 Imports System.IO.Ports
@@ -11,7 +9,6 @@ Imports System.text
 Imports System.Runtime.InteropServices
 Imports Microsoft.VisualBasic.ApplicationServices
 Imports Microsoft.VisualBasic
-Imports Microsoft.VisualBasic.Compatibility
 
 
 Partial Public Class Form1

@@ -1,7 +1,6 @@
 Option Strict Off
 Option Explicit On
 Imports Microsoft.Win32
-Imports Microsoft.VisualBasic.Compatibility
 Imports System.Math
 Imports System.Threading
 

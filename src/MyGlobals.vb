@@ -217,7 +217,6 @@ Module MyGlobals
         Public Shared Function Write_Printer(ByVal pBytes As IntPtr, ByVal Count As Int32) As Int32
             Dim bSuccess As Boolean
             Dim Error_Code As Int32
-            Dim Bytes_Sent As Int32
             Dim Bytes_Written As Int32
             Bytes_Written = 0
 

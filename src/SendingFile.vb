@@ -1,4 +1,3 @@
-Imports Scripting
 Public Class SendingFile
     Inherits System.Windows.Forms.Form
 

@@ -1,4 +1,3 @@
-Imports Scripting
 Public Class SendingFont
     Inherits System.Windows.Forms.Form
 

@@ -1,4 +1,3 @@
-Imports Scripting
 Public Class SendingImage
     Inherits System.Windows.Forms.Form
 

@@ -3,7 +3,7 @@ Imports System.IO
 Imports System.Linq
 Imports ConfigDB
 
-' The Host tab (J1), saving the host settings (J2), the Help and File menus (J29-J33).
+' The Host tab, saving the host settings, the Help and File menus.
 Public Class HostTests
 
     <Fact>
@@ -87,7 +87,7 @@ Public Class HostTests
         End Try
     End Sub
 
-    ' Help, About and locale (J29, J31, J32), started in a named culture that has no database of its own.
+    ' Help, About and locale, started in a named culture that has no database of its own.
     <Fact>
     Public Sub HelpMenuAndLocale()
         Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentUICulture

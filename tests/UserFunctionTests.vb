@@ -3,7 +3,7 @@ Imports System.Linq
 Imports System.Reflection
 Imports ConfigDB
 
-' The User Functions tab (J8-J15): commands, raw text, the reply log, files, clock, labels and resets.
+' The User Functions tab: commands, raw text, the reply log, files, clock, labels and resets.
 Public Class UserFunctionTests
 
     Private Shared ReadOnly STX As String = Chr(2)
