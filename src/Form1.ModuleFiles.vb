@@ -382,7 +382,7 @@ Partial Public Class Form1
         Dim modulescap() As String
 
 
-        chk = MsgBox("Once the files are deleted they cannot be restored!" + Chr(13) + Chr(10) + "Are you sure you want to delete these files?", MsgBoxStyle.YesNo, MyGlobals.SOLDANEXMsgBoxTitle)
+        chk = MsgBox("Once the files are deleted they cannot be restored!" + vbCrLf + "Are you sure you want to delete these files?", MsgBoxStyle.YesNo, MyGlobals.SOLDANEXMsgBoxTitle)
         If chk = MsgBoxResult.Yes Then
             For test = 0 To ListView1.SelectedItems.Count - 1
                 str1 = ListView1.SelectedItems.Item(test).Text
@@ -445,7 +445,7 @@ Partial Public Class Form1
                     ' "A,B,C," is shown as "A,B & C", and "A," as "A".
                     substring = Mid(substring, 1, substring.Length - 2) & " & " & str1
                 End If
-                chk = MsgBox("Modules " + substring + " should be packed when done deleting files." + Chr(13) + Chr(10) + "Pack these modules?", MsgBoxStyle.YesNo)
+                chk = MsgBox("Modules " + substring + " should be packed when done deleting files." + vbCrLf + "Pack these modules?", MsgBoxStyle.YesNo)
                 If chk = MsgBoxResult.Yes Then
                     For test = 0 To modulescap.Length - 2
                         sting = STX + "z" & modulescap(test)

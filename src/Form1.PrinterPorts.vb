@@ -31,7 +31,7 @@ Partial Public Class Form1
                 QueryPrinterS(print_query, query_delay)
                 If PtrResponseString <> "" Then StatusBar1.Panels(0).Text = "Completed sending command to serial port"
             Catch ex As Exception
-                MsgBox("Error sending command." & Chr(13) & Chr(10) & "Check serial connection and retry", 16, DMXMsgBoxTitle)
+                MsgBox("Error sending command." & vbCrLf & "Check serial connection and retry", MsgBoxStyle.Critical, DMXMsgBoxTitle)
                 ReadError = True
                 StatusBar1.Panels(0).Text = ""
             End Try
@@ -54,7 +54,7 @@ Partial Public Class Form1
                     If PtrResponseString <> "" Then StatusBar1.Panels(0).Text = "Completed sending command to parallel port"
                 End If
             Catch ex As Exception
-                MsgBox("Error sending command." & Chr(13) & Chr(10) & "Check parallel connection and retry", 16, DMXMsgBoxTitle)
+                MsgBox("Error sending command." & vbCrLf & "Check parallel connection and retry", MsgBoxStyle.Critical, DMXMsgBoxTitle)
                 ReadError = True
                 StatusBar1.Panels(0).Text = ""
             End Try
@@ -293,7 +293,7 @@ Partial Public Class Form1
         Next lvi
         ' No IsMirovan printer and every hardware port in use: lock the tabs and stop.
         If Ismirovan = True And Nullvalue = False Then
-            MsgBox("There are no free ports and no Mirovan-ZallaDex printer drivers installed." & Chr(13) & Chr(10) & _
+            MsgBox("There are no free ports and no Mirovan-ZallaDex printer drivers installed." & vbCrLf & _
               "This application requires a free port or a Mirovan-ZallaDex printer driver.", vbCritical, "Printer/Port Error")
             StatusBar1.Panels(1).Text = ""
             ToolBar2.Enabled = False
@@ -323,7 +323,7 @@ Partial Public Class Form1
         PortIndex = Array.IndexOf(InstPrinterTotal, thisDefault)
         If PortIndex <> -1 Then
             If InstalledPrinterList(PortIndex).IsMirovan = False Then
-                MsgBox("This is not a Mirovan-ZallaDex Printer. Please re-select" & Chr(13) & Chr(10) & _
+                MsgBox("This is not a Mirovan-ZallaDex Printer. Please re-select" & vbCrLf & _
                 InstalledPrinterList(PortIndex).InstalledPrinterName, vbInformation, "Selected Printer Error")
                 ' Falls back to the first row, so the list must hold at least one item here.
                 PrinterListview.Items(0).Selected = True
@@ -455,7 +455,7 @@ Partial Public Class Form1
             ' empty array.
             ReDim Preserve InstalledPrinterList(place - 1)
         Catch ex As Exception
-            MsgBox("Error in finding printers." & Chr(13) & Chr(10) & ex.ToString, 0 + 64 + 0)
+            MsgBox("Error in finding printers." & vbCrLf & ex.ToString, MsgBoxStyle.Information)
 
         End Try
 
@@ -497,7 +497,7 @@ Partial Public Class Form1
                 MyReg.Close()
             End If
         Catch ex As Exception
-            MsgBox("Error in finding printers." & Chr(13) & Chr(10) & ex.ToString, 0 + 64 + 0)
+            MsgBox("Error in finding printers." & vbCrLf & ex.ToString, MsgBoxStyle.Information)
             If Not (MyReg Is Nothing) Then MyReg.Close()
         End Try
 
@@ -528,7 +528,7 @@ Partial Public Class Form1
                 MyReg.Close()
             End If
         Catch ex As Exception
-            MsgBox("Error in finding printers." & Chr(13) & Chr(10) & ex.ToString, 0 + 64 + 0)
+            MsgBox("Error in finding printers." & vbCrLf & ex.ToString, MsgBoxStyle.Information)
             If Not (MyReg Is Nothing) Then MyReg.Close()
         End Try
 

@@ -454,8 +454,7 @@ Partial Public Class Form1
         answer = MsgBox("This will ERASE ALL FILES on the printer." & vbNewLine & _
                         "This includes database files. Database files are re-generated using factory defaults." & vbNewLine & _
                         "ARE YOU SURE?", MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.DefaultButton2, "Format Flash")
-        ' 6 is the value MsgBox returns for Yes, so any other answer sends nothing.
-        If answer = 6 Then
+        If answer = MsgBoxResult.Yes Then
             command = STX & "KcMCC*99"
             SendDataString(command)
         End If
@@ -483,7 +482,7 @@ Partial Public Class Form1
         answer = MsgBox("This will ERASE ALL FILES on Module J permanently." & vbNewLine & _
                         "There is NO way to recover them." & vbNewLine & _
                         "ARE YOU SURE?", MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.DefaultButton2, "Format Module J")
-        If answer = 6 Then
+        If answer = MsgBoxResult.Yes Then
             command = STX & "KcMCC*86"
             SendDataString(command)
         End If

@@ -213,7 +213,7 @@ Public Class fontload
                     ProtectModule(5) = asc_ext_cr
                 End If
             Else
-                MsgBox("Bitmap font IDs must be in the range of 100 to 999.", 16, "Bitmap Font ID Error")
+                MsgBox("Bitmap font IDs must be in the range of 100 to 999.", MsgBoxStyle.Critical, "Bitmap Font ID Error")
                 Exit Sub
             End If
         End If
@@ -533,8 +533,8 @@ Public Class fontload
         Dim result As Integer
         If ProtectedMods Then
             If UCase(ModuleIdent.Text) = "Y" Or UCase(ModuleIdent.Text) = "X" Then
-                result = MsgBox("This is a protected module. Are you sure you want to send a font to this module?", 4, "Protected Module")
-                If result = 7 Then
+                result = MsgBox("This is a protected module. Are you sure you want to send a font to this module?", MsgBoxStyle.YesNo, "Protected Module")
+                If result = MsgBoxResult.No Then
                     If PrinterCode = "Motorola" Then
                         ModuleIdent.Text = "D"
                     ElseIf PrinterCode = "Toshiba" Then

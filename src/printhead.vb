@@ -152,13 +152,13 @@ Public Class printhead
                 QueryPrinterDriver(Query_Command, 1500)
 
                 If PtrResponseString = "" Then
-                    MsgBox("Error communicating with printer." & vbCrLf & "Check printer driver advanced settings ""Print directly to printer"" is checked and try again.", 16, SOLDANEXMsgBoxTitle)
+                    MsgBox("Error communicating with printer." & vbCrLf & "Check printer driver advanced settings ""Print directly to printer"" is checked and try again.", MsgBoxStyle.Critical, SOLDANEXMsgBoxTitle)
                     ReadError = True
                     Me.Cursor = Cursors.Arrow
                     Exit Sub
                 End If
             Catch ex As Exception
-                MsgBox("Error communicating with printer." & vbCrLf & "Check printer connection and try again.", 16, SOLDANEXMsgBoxTitle)
+                MsgBox("Error communicating with printer." & vbCrLf & "Check printer connection and try again.", MsgBoxStyle.Critical, SOLDANEXMsgBoxTitle)
                 ReadError = True
                 Exit Sub
             End Try
@@ -171,13 +171,13 @@ Public Class printhead
                     ' wait, not after the call returns.
                     QueryPrinterS(Query_Command, 500)
                     If PtrResponseString = "" Then
-                        MsgBox("Error communicating with printer." & vbCrLf & "Check serial connection and try again.", 16, SOLDANEXMsgBoxTitle)
+                        MsgBox("Error communicating with printer." & vbCrLf & "Check serial connection and try again.", MsgBoxStyle.Critical, SOLDANEXMsgBoxTitle)
                         ReadError = True
                         Me.Cursor = Cursors.Arrow
                         Exit Sub
                     End If
                 Catch ex As Exception
-                    MsgBox("Error communicating with printer." & vbCrLf & "Check serial connection and try again.", 16, SOLDANEXMsgBoxTitle)
+                    MsgBox("Error communicating with printer." & vbCrLf & "Check serial connection and try again.", MsgBoxStyle.Critical, SOLDANEXMsgBoxTitle)
                     ReadError = True
                     Exit Sub
                 End Try
@@ -498,12 +498,12 @@ Public Class printhead
                 QueryPrinterDriver(DotCommand, 5000)
 
                 If PtrResponseString = "" Then
-                    MsgBox("Error communicating with printer." & vbCrLf & "Check printer driver advanced settings ""Print directly to printer"" is checked and try again.", 16, SOLDANEXMsgBoxTitle)
+                    MsgBox("Error communicating with printer." & vbCrLf & "Check printer driver advanced settings ""Print directly to printer"" is checked and try again.", MsgBoxStyle.Critical, SOLDANEXMsgBoxTitle)
                     ReadError = True
                     Me.Cursor = Cursors.Arrow
                 End If
             Catch ex As Exception
-                MsgBox("Error communicating with printer." & vbCrLf & "Check printer connection and try again.", 16, SOLDANEXMsgBoxTitle)
+                MsgBox("Error communicating with printer." & vbCrLf & "Check printer connection and try again.", MsgBoxStyle.Critical, SOLDANEXMsgBoxTitle)
                 ReadError = True
             End Try
         Else
@@ -513,12 +513,12 @@ Public Class printhead
 
 
                     If PtrResponseString = "" Then
-                        MsgBox("Error communicating with printer." & vbCrLf & "Check serial connection and try again.", 16, SOLDANEXMsgBoxTitle)
+                        MsgBox("Error communicating with printer." & vbCrLf & "Check serial connection and try again.", MsgBoxStyle.Critical, SOLDANEXMsgBoxTitle)
                         ReadError = True
                         Me.Cursor = Cursors.Arrow
                     End If
                 Catch ex As Exception
-                    MsgBox("Error communicating with printer." & vbCrLf & "Check serial connection and try again.", 16, SOLDANEXMsgBoxTitle)
+                    MsgBox("Error communicating with printer." & vbCrLf & "Check serial connection and try again.", MsgBoxStyle.Critical, SOLDANEXMsgBoxTitle)
                     ReadError = True
                 End Try
             ElseIf Mid(selectedport, 1, 3) = "LPT" Then
@@ -905,7 +905,7 @@ Public Class printhead
 
             If bSuccess = False Then
                 dwError = Marshal.GetLastWin32Error()
-                MsgBox("Unable to open write channel. Error # " & dwError, 16)
+                MsgBox("Unable to open write channel. Error # " & dwError, MsgBoxStyle.Critical)
                 Return False
             End If
 
@@ -916,7 +916,7 @@ Public Class printhead
 
             If Not started Then
                 dwError = Marshal.GetLastWin32Error()
-                MsgBox("Unable to StartDocPrinter. Error # " & dwError, 16)
+                MsgBox("Unable to StartDocPrinter. Error # " & dwError, MsgBoxStyle.Critical)
                 Return False
             End If
 
@@ -930,7 +930,7 @@ Public Class printhead
             ' If you did not succeed, GetLastError will give you the cause.
             If Not bSuccess Then
                 dwError = Marshal.GetLastWin32Error()
-                MsgBox("Unable to Open Read Channel. Error # " & dwError, 16)
+                MsgBox("Unable to Open Read Channel. Error # " & dwError, MsgBoxStyle.Critical)
                 Return False
             End If
 
@@ -947,14 +947,14 @@ Public Class printhead
             bSuccess = ClosePrinter(rPrinter)
             If Not bSuccess Then
                 dwError = Marshal.GetLastWin32Error()
-                MsgBox("Unable to Close Read Channel. Error # " & dwError, 16)
+                MsgBox("Unable to Close Read Channel. Error # " & dwError, MsgBoxStyle.Critical)
             End If
 
             bSuccess = EndDocPrinter(wPrinter)
 
             If Not bSuccess Then
                 dwError = Marshal.GetLastWin32Error()
-                MsgBox("Unable to EndDocPrinter. Error # " & dwError, 16)
+                MsgBox("Unable to EndDocPrinter. Error # " & dwError, MsgBoxStyle.Critical)
             End If
 
             bSuccess = ClosePrinter(wPrinter)
@@ -962,7 +962,7 @@ Public Class printhead
 
             If Not bSuccess Then
                 dwError = Marshal.GetLastWin32Error()
-                MsgBox("Unable to Close Write Channel. Error # " & dwError, 16)
+                MsgBox("Unable to Close Write Channel. Error # " & dwError, MsgBoxStyle.Critical)
             End If
 
             ' Both handles go back to Zero so the guards in Write_Printer and Read_Printer see
@@ -989,8 +989,8 @@ Public Class printhead
             ' First check to see if a print handle is open
 
             If wPrinter.Equals(System.IntPtr.Zero) Then
-                MsgBox("Unable to find an open Write Channel.", 16)
-                MsgBox("Write handle is Null, so write aborted.", 16)
+                MsgBox("Unable to find an open Write Channel.", MsgBoxStyle.Critical)
+                MsgBox("Write handle is Null, so write aborted.", MsgBoxStyle.Critical)
                 Exit Function
             End If
 
@@ -1001,7 +1001,7 @@ Public Class printhead
 
             If Not bSuccess Then
                 dwError = Marshal.GetLastWin32Error()
-                MsgBox("Unable to StartPagePrinter. Error # " & dwError, 16)
+                MsgBox("Unable to StartPagePrinter. Error # " & dwError, MsgBoxStyle.Critical)
                 Exit Function
             End If
 
@@ -1010,14 +1010,14 @@ Public Class printhead
             ' If you did not succeed, GetLastError will give you the cause.
             If Not bSuccess Then
                 dwError = Marshal.GetLastWin32Error()
-                MsgBox("Unable to write data. Error # " & dwError, 16)
+                MsgBox("Unable to write data. Error # " & dwError, MsgBoxStyle.Critical)
             End If
 
             bSuccess = EndPagePrinter(wPrinter)
 
             If Not bSuccess Then
                 dwError = Marshal.GetLastWin32Error()
-                MsgBox("Unable to EndPagePrinter. Error # " & dwError, 16)
+                MsgBox("Unable to EndPagePrinter. Error # " & dwError, MsgBoxStyle.Critical)
             End If
 
             Return dwWritten
@@ -1034,8 +1034,8 @@ Public Class printhead
             ' First check to see if a print handle is open
 
             If rPrinter.Equals(System.IntPtr.Zero) Then
-                MsgBox("Unable to find an open Read Channel.", 16)
-                MsgBox("Read handle is Null, so read aborted.", 16)
+                MsgBox("Unable to find an open Read Channel.", MsgBoxStyle.Critical)
+                MsgBox("Read handle is Null, so read aborted.", MsgBoxStyle.Critical)
                 Exit Function
             End If
 
@@ -1046,7 +1046,7 @@ Public Class printhead
             ' If you did not succeed, GetLastError will give you the cause.
             If Not bSuccess Then
                 dwError = Marshal.GetLastWin32Error()
-                MsgBox("Unable to read data. Error # " & dwError, 16)
+                MsgBox("Unable to read data. Error # " & dwError, MsgBoxStyle.Critical)
             End If
 
 
