@@ -63,7 +63,7 @@ Partial Public Class Form1
                 ' metric the limit is the head width in inches taken to tenths of a millimetre:
                 ' 4.1 inches gives 1041, matched by 104.1 on the control. In inches it is the
                 ' head width times ten: 41, matched by 4.10 on the control.
-                If StrComp(CType(num, Control).Name, "LW") = 0 And NumericValue * 10 = maxcompareval Then
+                If StrComp(num.Name, "LW") = 0 And NumericValue * 10 = maxcompareval Then
                     configcommand = "9999"
                 Else
                     ' The number of decimal places sets the scale of the number sent: 4.25 with
@@ -135,7 +135,7 @@ Partial Public Class Form1
                 If controlname = "pS" Or controlname = "SS" Or controlname = "BS" Or controlname = "FS" Then
                     par = CInt(TempValue)
                     If par >= 10 And par <= 120 Then
-                        TempValue = Chr(CStr((par - 10) / 5 + 65))
+                        TempValue = Chr((par - 10) / 5 + 65)
                     ElseIf par >= 130 And par <= 150 Then
                         TempValue = Chr(CType(par - (42 + 9 * (par - 130) / 10), Integer))
                     ElseIf par >= 160 And par <= 200 Then
@@ -313,7 +313,7 @@ Partial Public Class Form1
                 Dim sep(0) As Char
                 sep(0) = "."c
                 octet = tmpIP.Split(sep)
-                If StrComp(CType(ctl, Control).Name, "NTI") = 0 Then
+                If StrComp(ctl.Name, "NTI") = 0 Then
                     If octet(0) = "255" And octet(1) = "255" And octet(2) = "255" And octet(3) = "255" Or octet(0) = "127" Then
                         MsgBox("Invalid IP address. Please check.", vbCritical)
                         InvalidIP = True
@@ -340,8 +340,8 @@ Partial Public Class Form1
 
                 ' WSP2 and WSL2 are never sent, nor is any disabled text box. WS1 to WS4 are left
                 ' out when shorter than four characters.
-                If StrComp(CType(tBox, Control).Name, "WSP2") <> 0 And StrComp(CType(tBox, Control).Name, "WSL2") <> 0 And CType(tBox, Control).Enabled = True Then
-                    If (StrComp(CType(tBox, Control).Name, "WS1") = 0 Or StrComp(CType(tBox, Control).Name, "WS2") = 0 Or StrComp(CType(tBox, Control).Name, "WS3") = 0 Or StrComp(CType(tBox, Control).Name, "WS4") = 0) And Len(tBox.Text) < 4 Then
+                If StrComp(tBox.Name, "WSP2") <> 0 And StrComp(tBox.Name, "WSL2") <> 0 And tBox.Enabled = True Then
+                    If (StrComp(tBox.Name, "WS1") = 0 Or StrComp(tBox.Name, "WS2") = 0 Or StrComp(tBox.Name, "WS3") = 0 Or StrComp(tBox.Name, "WS4") = 0) And Len(tBox.Text) < 4 Then
                         Continue For
                     End If
                     configurestring = configurestring & controlname & tBox.Text & ";"
@@ -608,7 +608,7 @@ Partial Public Class Form1
         If ReadError = False Then
 
             Try
-                hPort1 = CreateFile(LPTPORT, GENERIC_WRITE, 2, sa, OPEN_EXISTING, 0, 0)
+                hPort1 = CreateFile(LPTPORT, GENERIC_WRITE, FILE_SHARE_WRITE, sa, OPEN_EXISTING, 0, 0)
 
                 Dim hpp As New IntPtr(hPort1)
 
@@ -641,7 +641,7 @@ Partial Public Class Form1
             Threading.Thread.Sleep(response_delay)
 
             Try
-                hPort2 = CreateFile(LPTPORT, GENERIC_READ, 1, sa, OPEN_EXISTING, 0, 0)
+                hPort2 = CreateFile(LPTPORT, GENERIC_READ, FILE_SHARE_READ, sa, OPEN_EXISTING, 0, 0)
 
                 Dim hp2 As New IntPtr(hPort2)
 
@@ -651,7 +651,7 @@ Partial Public Class Form1
                 Dim fs As New System.IO.FileStream(hiPort2, IO.FileAccess.Read, False)
                 Dim sr As New System.IO.BinaryReader(fs)
                 Dim ByteIn As Array
-                Dim gitter As Short
+                Dim byteIndex As Short
                 Dim loopct As Short
 
                 ByteIn = sr.ReadBytes(10000)
@@ -664,8 +664,8 @@ Partial Public Class Form1
                     ' empty read gives -2 here and appends nothing.
                     loopct = UBound(ByteIn, 1) - 1
 
-                    For gitter = 0 To loopct
-                        PtrResponseString = PtrResponseString & Chr(ByteIn(gitter))
+                    For byteIndex = 0 To loopct
+                        PtrResponseString = PtrResponseString & Chr(ByteIn(byteIndex))
                     Next
                 End If
 
@@ -689,7 +689,7 @@ Partial Public Class Form1
         PtrResponseString = ""
 
         Try
-            hPort2 = CreateFile(LPTPORT, GENERIC_READ, 1, sa, OPEN_EXISTING, 0, 0)
+            hPort2 = CreateFile(LPTPORT, GENERIC_READ, FILE_SHARE_READ, sa, OPEN_EXISTING, 0, 0)
 
             Dim hp As New IntPtr(hPort2)
 

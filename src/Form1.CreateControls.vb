@@ -16,7 +16,7 @@ Partial Public Class Form1
         ' Create the controls and set their properties
         Dim j As Short
         Dim c As String
-        Dim g, colWidth, rowheight, xPos, Yval, ctlHeight, lblWidth As Short
+        Dim g, colWidth, rowheight, xPos, editorXPos, ctlHeight, lblWidth As Short
         Dim m, p, op, cfg, com, prt As Short
         Dim l0 As Short, l1 As Short
         Dim n, y As String
@@ -49,9 +49,8 @@ Partial Public Class Form1
         'set row width, label width
         colWidth = 200
         xPos = 20
-        ' Yval is the x coordinate of the editor column. 20 plus the 250 label width gives 270, so
-        ' editors start where labels end.
-        Yval = 270
+        ' The editor column starts where labels end: 20 plus the 250 label width.
+        editorXPos = 270
         rowheight = 40
         lblWidth = 250
         ctlHeight = 40
@@ -160,7 +159,7 @@ Partial Public Class Form1
                     pn(counter).Size = New System.Drawing.Size(colWidth, ctlHeight)
                     ' This is a placeholder position. Each ConfigArea case below moves the box to
                     ' its own tab row, 5 + 40 × row.
-                    pn(counter).Location = New System.Drawing.Point(Yval, 5 + rowheight * (counter + 1))
+                    pn(counter).Location = New System.Drawing.Point(editorXPos, 5 + rowheight * (counter + 1))
                     pn(counter).Name = MnemonicData(counter).Mnemonic
 
                     'Get command for this mnemonic
@@ -209,7 +208,7 @@ Partial Public Class Form1
                     Select Case MnemonicData(counter).ConfigArea
                         Case "MediaBasic" 'set up the possible selections and the current value
                             l1 = 0
-                            pn(counter).Location = New System.Drawing.Point(Yval, 5 + rowheight * m)
+                            pn(counter).Location = New System.Drawing.Point(editorXPos, 5 + rowheight * m)
 
                             'Default Stripper selection for S Model is reflective     // Defect# 1795
                             If Mid$(PrinterModel, 1, 1) = "S" And pn(counter).Name = "ST" Then
@@ -242,7 +241,7 @@ Partial Public Class Form1
 
                         Case "LabelSense"
                             l1 = 0
-                            pn(counter).Location = New System.Drawing.Point(Yval, 5 + rowheight * p)
+                            pn(counter).Location = New System.Drawing.Point(editorXPos, 5 + rowheight * p)
                             Do While l1 < selections_count
                                 If SelectionsKey(l1) = MnemonicData(counter).MnemonicKey Then
                                     pn(counter).Items.Add(Selections(l1))
@@ -258,7 +257,7 @@ Partial Public Class Form1
 
                         Case "Print"
                             l1 = 0
-                            pn(counter).Location = New System.Drawing.Point(Yval, 5 + rowheight * prt)
+                            pn(counter).Location = New System.Drawing.Point(editorXPos, 5 + rowheight * prt)
 
                             'Default Stripper selection for E4000e is cut //  Defect# 1795
                             If pn(counter).Name = "SL" Then
@@ -304,7 +303,7 @@ Partial Public Class Form1
 
                         Case "Comms"
                             l1 = 0
-                            pn(counter).Location = New System.Drawing.Point(Yval, commOffset + 5 + rowheight * com)
+                            pn(counter).Location = New System.Drawing.Point(editorXPos, commOffset + 5 + rowheight * com)
                             Do While l1 < selections_count
                                 If SelectionsKey(l1) = MnemonicData(counter).MnemonicKey Then
                                     pn(counter).Items.Add(Selections(l1))
@@ -319,7 +318,7 @@ Partial Public Class Form1
 
                         Case "Options"
                             l1 = 0
-                            pn(counter).Location = New System.Drawing.Point(Yval, 5 + rowheight * op)
+                            pn(counter).Location = New System.Drawing.Point(editorXPos, 5 + rowheight * op)
                             Do While l1 < selections_count
                                 If SelectionsKey(l1) = MnemonicData(counter).MnemonicKey Then
                                     pn(counter).Items.Add(Selections(l1))
@@ -334,7 +333,7 @@ Partial Public Class Form1
 
                         Case "Configuration"
                             l1 = 0
-                            pn(counter).Location = New System.Drawing.Point(Yval, 5 + rowheight * cfg)
+                            pn(counter).Location = New System.Drawing.Point(editorXPos, 5 + rowheight * cfg)
                             ' LS lists ENGLISH followed by every entry in PrinterLanguages.
                             If pn(counter).Name = "LS" Then
                                 pn(counter).Items.Add("ENGLISH")
@@ -430,7 +429,7 @@ Partial Public Class Form1
 
                     pna(counter) = New NumericUpDown
                     pna(counter).Size = New System.Drawing.Size(colWidth, ctlHeight)
-                    pna(counter).Location = New System.Drawing.Point(Yval, 5 + rowheight * (counter + 1))
+                    pna(counter).Location = New System.Drawing.Point(editorXPos, 5 + rowheight * (counter + 1))
                     pna(counter).Name = MnemonicData(counter).Mnemonic
 
                     'Get command for this mnemonic
@@ -444,7 +443,7 @@ Partial Public Class Form1
 
                         Case "MediaBasic"
                             l1 = 0
-                            pna(counter).Location = New System.Drawing.Point(Yval, 5 + rowheight * m)
+                            pna(counter).Location = New System.Drawing.Point(editorXPos, 5 + rowheight * m)
                             ' Every range row with this key is applied in turn, so if several
                             ' match, the last one's limits and reading are kept.
                             Do While l1 < ranges_count
@@ -532,7 +531,7 @@ Partial Public Class Form1
 
                         Case "LabelSense"
                             l1 = 0
-                            pna(counter).Location = New System.Drawing.Point(Yval, 5 + rowheight * p)
+                            pna(counter).Location = New System.Drawing.Point(editorXPos, 5 + rowheight * p)
                             Do While l1 < ranges_count
                                 If RangesArray(l1).RangesKey = MnemonicData(counter).MnemonicKey Then
                                     y = GetNumericData(c, RangesArray(l1).RangesUnits)
@@ -586,7 +585,7 @@ Partial Public Class Form1
 
                         Case "Print"
                             l1 = 0
-                            pna(counter).Location = New System.Drawing.Point(Yval, 5 + rowheight * prt)
+                            pna(counter).Location = New System.Drawing.Point(editorXPos, 5 + rowheight * prt)
 
                             Do While l1 < ranges_count
                                 If RangesArray(l1).RangesKey = MnemonicData(counter).MnemonicKey Then
@@ -742,7 +741,7 @@ Partial Public Class Form1
 
                         Case "Comms"
                             l1 = 0
-                            pna(counter).Location = New System.Drawing.Point(Yval, commOffset + 5 + rowheight * com)
+                            pna(counter).Location = New System.Drawing.Point(editorXPos, commOffset + 5 + rowheight * com)
                             Do While l1 < ranges_count
                                 If RangesArray(l1).RangesKey = MnemonicData(counter).MnemonicKey Then
                                     y = GetNumericData(c, RangesArray(l1).RangesUnits)
@@ -786,7 +785,7 @@ Partial Public Class Form1
 
                         Case "Options"
                             l1 = 0
-                            pna(counter).Location = New System.Drawing.Point(Yval, 5 + rowheight * op)
+                            pna(counter).Location = New System.Drawing.Point(editorXPos, 5 + rowheight * op)
                             Do While l1 < ranges_count
                                 If RangesArray(l1).RangesKey = MnemonicData(counter).MnemonicKey Then
 
@@ -854,7 +853,7 @@ Partial Public Class Form1
                             ' model starting with "EX" is excluded from the overrides below.
                             SelectPrinter = Mid$(PrinterModel, 1, 2)
                             l1 = 0
-                            pna(counter).Location = New System.Drawing.Point(Yval, 5 + rowheight * cfg)
+                            pna(counter).Location = New System.Drawing.Point(editorXPos, 5 + rowheight * cfg)
 
                             Do While l1 < ranges_count
                                 If RangesArray(l1).RangesKey = MnemonicData(counter).MnemonicKey Then
@@ -981,7 +980,7 @@ Partial Public Class Form1
                     ctlip(counter).Size = New System.Drawing.Size(colWidth, ctlHeight)
                     ' Position comes from rowPos rather than the tab counter, so it matches the
                     ' label only when the mnemonic is in Comms.
-                    ctlip(counter).Location = New System.Drawing.Point(Yval, rowPos)
+                    ctlip(counter).Location = New System.Drawing.Point(editorXPos, rowPos)
                     ctlip(counter).Name = MnemonicData(counter).Mnemonic
 
                     'add the control to the tab
@@ -1038,7 +1037,7 @@ Partial Public Class Form1
 
                     'Set textbox size and location
                     pnt0(counter).Size = New System.Drawing.Size(colWidth, ctlHeight)
-                    pnt0(counter).Location = New System.Drawing.Point(Yval, rowPos)
+                    pnt0(counter).Location = New System.Drawing.Point(editorXPos, rowPos)
                     pnt0(counter).Name = MnemonicData(counter).Mnemonic
 
                     ' All WiFi text fields share the WiFiDisabled rule. Masking, hex checking and

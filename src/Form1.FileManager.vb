@@ -233,7 +233,7 @@ Partial Public Class Form1
                     Dim FileByte() As Byte
                     Dim InFile As New FileStream(SendFileName, FileMode.Open, FileAccess.Read)
 
-                    Dim BinReader As New BinaryReader(CType(InFile, Stream))
+                    Dim BinReader As New BinaryReader(InFile)
                     ' Only the first four bytes are read to classify the file. A file shorter than
                     ' four bytes yields a shorter string, which matches no signature and is sent
                     ' as an ordinary file.
@@ -316,7 +316,7 @@ Partial Public Class Form1
         Dim FileByte(), Send() As Byte
         Dim InFile As New FileStream(SendFileName, FileMode.Open, FileAccess.Read)
 
-        Dim BinReader As New BinaryReader(CType(InFile, Stream))
+        Dim BinReader As New BinaryReader(InFile)
         ' The file is sent in 16-byte chunks with one progress step per chunk. Maximum is
         ' SendFilesize / 16 rounded by CInt, while the loop runs once per started chunk. For
         ' example, 100 bytes gives Maximum 6 but 7 steps.
@@ -370,7 +370,7 @@ Partial Public Class Form1
 
         Dim InFile As New FileStream(SendFileName, FileMode.Open, FileAccess.Read)
 
-        Dim BinReader As New BinaryReader(CType(InFile, Stream))
+        Dim BinReader As New BinaryReader(InFile)
         length = 16
         SendingPosition = 0
         BytesLeft = SendFilesize
@@ -390,7 +390,7 @@ Partial Public Class Form1
 
         PortHandle = New IntPtr(hPort)
         Dim PrintFile As New FileStream(PortHandle, FileAccess.Write, False)
-        Dim LptWriter As New BinaryWriter(CType(PrintFile, Stream))
+        Dim LptWriter As New BinaryWriter(PrintFile)
         account = CInt(SendFilesize / length)
         ' The progress form is updated and hidden on the UI thread, as in Sending_Serial.
         SendFilePic.Invoke(New MethodInvoker(Sub() SendFilePic.ProgressBar1.Maximum = account))

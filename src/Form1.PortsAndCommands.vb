@@ -93,7 +93,7 @@ Partial Public Class Form1
 				M = 0
 				Do
 					If HWPorts(M).InUse = False Then ' if its a valid port and not in use, then list it as a selection
-						HostSelectedPort.Items.Add(CType(HWPorts(M).HWPort, Object))
+						HostSelectedPort.Items.Add(HWPorts(M).HWPort)
 						PrinterListview.Items.Add(HWPorts(M).HWPort)
 						' Com1 counts list rows so far and is the row index used to add sub-items
 						' below. Rows must be added in this order.
@@ -116,7 +116,7 @@ Partial Public Class Form1
 			EndInd = HostSelectedPort.Items.Count
 			For M = 0 To EndInd - 1
 				' Restores the earlier selection if it is still listed, otherwise the first entry.
-				If LastUsedPort <> CType(HostSelectedPort.Items.Item(M), Object) Then
+				If LastUsedPort <> HostSelectedPort.Items.Item(M) Then
 					HostSelectedPort.SelectedIndex = 0
 				Else
 					HostSelectedPort.SelectedIndex = M
@@ -367,13 +367,13 @@ Partial Public Class Form1
 
 	Private Sub ReadDBStrings()
 		Dim X As Integer = 0
-		Dim Cnection As OleDb.OleDbConnection = New OleDb.OleDbConnection
-		Cnection.ConnectionString = ConfiguratorString
-		Cnection.Open()
+		Dim myConnection As OleDb.OleDbConnection = New OleDb.OleDbConnection
+		myConnection.ConnectionString = ConfiguratorString
+		myConnection.Open()
 		Dim reader As OleDb.OleDbDataReader = Nothing
 		' The reader and the connection are closed even when the query or a row fails.
 		Try
-			Dim Command As OleDb.OleDbCommand = New OleDb.OleDbCommand("Select * from ConfigStrings order by ID", Cnection)
+			Dim Command As OleDb.OleDbCommand = New OleDb.OleDbCommand("Select * from ConfigStrings order by ID", myConnection)
 			reader = Command.ExecuteReader(CommandBehavior.SequentialAccess)
 			While reader.Read()
 				' StringData fills from index 0 in ID order and must already hold enough slots.
@@ -389,7 +389,7 @@ Partial Public Class Form1
 			End While
 		Finally
 			If Not reader Is Nothing Then reader.Close()
-			Cnection.Close()
+			myConnection.Close()
 		End Try
 		' Trimmed to the rows read. With no rows it becomes empty.
 		ReDim Preserve StringData(X - 1)

@@ -134,7 +134,7 @@ Module MyGlobals
         Public Shared Function Open_Printer(ByVal szPrinterName As String) As Boolean
 
             Dim bSuccess As Boolean
-            Dim Mode As Int32
+            Dim started As Int32
             Dim Error_Code As Int32
             ' Set up the Printer_Defaults structure and 
             ' set up the DOCINFOW structure:
@@ -142,7 +142,7 @@ Module MyGlobals
             PrinterDefaults.pDevMode = 0&
 
             ' Specify what you want to do with the printer:
-            PrinterDefaults.DesiredAccess = 983052
+            PrinterDefaults.DesiredAccess = PRINTER_ALL_ACCESS
 
             Dim di As New DOCINFOW
             ' Set up the DOCINFOW structure:
@@ -152,14 +152,14 @@ Module MyGlobals
 
             ' The handle goes into the module-level wPrinter, which Write_Printer, Read_Printer
             ' and Close_Printer all share, so only one session can be open at a time.
-            bSuccess = OpenPrinter(szPrinterName, wPrinter, CType(0&, Int64))
+            bSuccess = OpenPrinter(szPrinterName, wPrinter, 0&)
 
             If bSuccess = False Then
                 Error_Code = Marshal.GetLastWin32Error()
                 MsgBox("Unable to open write channel. Error # " & CType(Error_Code, String), MsgBoxStyle.Critical, Nothing)
             Else
-                Mode = StartDocPrinter(wPrinter, 1, di)
-                If Mode = False Then
+                started = StartDocPrinter(wPrinter, 1, di)
+                If started = False Then
                     Error_Code = Marshal.GetLastWin32Error()
                     MsgBox("Unable to StartDocPrinter. Error # " & CType(Error_Code, String), MsgBoxStyle.Critical, Nothing)
                     bSuccess = False
@@ -167,7 +167,7 @@ Module MyGlobals
                     ' The read channel is opened on SelectedPrinterPort, not on szPrinterName.
                     ' This happens only after the write channel has opened and its document has
                     ' started.
-                    bSuccess = OpenPrinter(SelectedPrinterPort, rPrinter, CType(0&, Int64))
+                    bSuccess = OpenPrinter(SelectedPrinterPort, rPrinter, 0&)
                     If bSuccess = False Then
                         Error_Code = Marshal.GetLastWin32Error()
                         MsgBox("Unable to Open Read Channel. Error # " & CType(Error_Code, String), MsgBoxStyle.Critical, Nothing)
@@ -413,17 +413,17 @@ Module MyGlobals
     Public Sub ParallelSend(ByVal DataToSend As String)
         Dim atts As SECURITY_ATTRIBUTES
         Dim hPort As Short
-        Dim handled As IntPtr
+        Dim portHandle As IntPtr
         Dim fils As System.IO.FileStream
         Try
             hPort = CreateFile(LPTPORT, GENERIC_WRITE, FILE_SHARE_WRITE, atts, OPEN_EXISTING, 0, 0)
 
-            handled = CType(hPort, System.IntPtr)
+            portHandle = CType(hPort, System.IntPtr)
 
             ' ownsHandle is False, so closing the stream leaves the port handle open. CloseHandle
             ' below releases it. An invalid handle makes this constructor throw, and the Catch below
             ' reports the port error.
-            fils = New System.IO.FileStream(handled, System.IO.FileAccess.Write, False)
+            fils = New System.IO.FileStream(portHandle, System.IO.FileAccess.Write, False)
 
             Dim sw As System.IO.StreamWriter = New System.IO.StreamWriter(fils)
             Dim kind As String
@@ -454,14 +454,14 @@ Module MyGlobals
     Public Sub ParallelSendBytes(ByVal DataToSend As Byte)
         Dim atts As SECURITY_ATTRIBUTES
         Dim hPort As Short
-        Dim handled As IntPtr
+        Dim portHandle As IntPtr
         Dim fils As System.IO.FileStream
         Try
             hPort = CreateFile(LPTPORT, GENERIC_WRITE, FILE_SHARE_WRITE, atts, OPEN_EXISTING, 0, 0)
-            handled = CType(hPort, System.IntPtr)
-            fils = New System.IO.FileStream(handled, System.IO.FileAccess.Write, False)
+            portHandle = CType(hPort, System.IntPtr)
+            fils = New System.IO.FileStream(portHandle, System.IO.FileAccess.Write, False)
             Dim sw As System.IO.BinaryWriter = New System.IO.BinaryWriter(fils)
-            sw.Write(CType(DataToSend, Byte))
+            sw.Write(DataToSend)
             sw.Flush()
             sw.Close()
             fils.Close()
@@ -537,9 +537,7 @@ Module MyGlobals
     ''' gives 36 and "z" gives 61. A character not in the alphabet gives -1.
     ''' </summary>
     Public Function base62_to_integer(ByVal chartofind As String)
-        Dim indexofchar As Integer
-        indexofchar = base62.IndexOf(chartofind)
-        Return indexofchar
+        Return base62.IndexOf(chartofind)
     End Function
 
     ''' <summary>
@@ -547,9 +545,7 @@ Module MyGlobals
     ''' Other values make Chars throw ArgumentOutOfRangeException.
     ''' </summary>
     Public Function integer_to_base62(ByVal indexofchar As Integer)
-        Dim base62character As String
-        base62character = CType(base62.Chars(indexofchar), String)
-        Return base62character
+        Return CType(base62.Chars(indexofchar), String)
     End Function
 
     ''' <summary>
@@ -627,7 +623,7 @@ Module MyGlobals
         For Count = 0 To Bytes_Read - 1
             b(Count) = Marshal.ReadByte(iMem, Count)
             ' Chr maps each byte through the current ANSI code page, one character per byte.
-            cRet = cRet & CType(Chr(b(Count)), String)
+            cRet = cRet & Chr(b(Count))
         Next
         ' clean up
         Count = GlobalUnlock(pMem)

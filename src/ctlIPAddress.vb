@@ -151,9 +151,7 @@ Public Class ctlIPAddress
         End If
     End Function
     Public Overloads Sub SetAddress(ByVal address As System.Net.IPAddress)
-        Dim sAddress As String = address.ToString
-
-        SetAddress(sAddress)
+        SetAddress(address.ToString)
     End Sub
     Public Overloads Sub SetAddress(ByVal address As String)
         Dim aryFields(3) As String

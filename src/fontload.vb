@@ -124,8 +124,8 @@ Public Class fontload
     ''' module protect command.
     ''' </summary>
     Private Sub StoreFont_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StoreFont.Click
-        Dim file_ext, filename_with_path As String
-        Dim sfctr, asc_ext_cr, filelength, count As Integer
+        Dim hex_size, filename_with_path As String
+        Dim hex_digits, asc_ext_cr, filelength, count As Integer
         Dim finfo, fi As FileInfo
         Dim size_string(7), FontSend(), getid(16) As Byte
         Dim SerialSendThread As New System.Threading.Thread(AddressOf Sending_Serial)
@@ -155,13 +155,13 @@ Public Class fontload
             ' The TTF size goes out as 8 ASCII hex digits, zero padded. For example, 5000 bytes
             ' gives "1388", padded to "00001388", sent as the bytes
             ' '0','0','0','0','1','3','8','8'.
-            file_ext = Hex(filelength)
-            sfctr = Len(file_ext)
-            For count = 1 To (8 - sfctr)
-                file_ext = "0" & file_ext
+            hex_size = Hex(filelength)
+            hex_digits = Len(hex_size)
+            For count = 1 To (8 - hex_digits)
+                hex_size = "0" & hex_size
             Next count
             For count = 0 To 7
-                size_string(count) = Asc(Mid(file_ext, count + 1, 1))
+                size_string(count) = Asc(Mid(hex_size, count + 1, 1))
             Next count
             PtrSetup = SOH & "D" & vbCrLf & STX & "i" & UCase(ModuleIdent.Text) & "T" & FontID.Text & FontName.Text
             ' For modules Y and X the "0" form of the Kp command is sent before the setup.
@@ -188,7 +188,7 @@ Public Class fontload
             ' The check is on length alone. Three characters are needed for getid below to come
             ' out at exactly 16 bytes.
             If Len(FontID.Text) = 3 Then
-                PtrSetup = SOH & "D" & vbCrLf & STX & "X" & UCase(ModuleIdent.Text) & vbCrLf & Chr(27) & "*c" & FontID.Text & "D"
+                PtrSetup = SOH & "D" & vbCrLf & STX & "X" & UCase(ModuleIdent.Text) & vbCrLf & ESC & "*c" & FontID.Text & "D"
                 ' With a one-character module and a three-character ID, this string is exactly 16
                 ' characters: SOH, D, CR, LF, STX, X, module, CR, LF, ESC, *, c, three ID digits,
                 ' D. The copy is taken before any protect prefix is added.
@@ -225,19 +225,19 @@ Public Class fontload
                 RawPrinterHelper.SendStringToPrinter(SelectedPrinterDriver, PtrSetup & vbCrLf)
                 ' SendBytesToPrinter takes an unmanaged pointer, so the bytes are copied into
                 ' CoTaskMem and freed right after the call.
-                Dim pDevMode5 As IntPtr = Marshal.AllocCoTaskMem(8)
-                Marshal.Copy(size_string, 0, pDevMode5, 8)
-                parallel_returnvals = RawPrinterHelper.SendBytesToPrinter(SelectedPrinterDriver, pDevMode5, 8)
-                Marshal.FreeCoTaskMem(pDevMode5)
+                Dim pHeaderBytes As IntPtr = Marshal.AllocCoTaskMem(8)
+                Marshal.Copy(size_string, 0, pHeaderBytes, 8)
+                parallel_returnvals = RawPrinterHelper.SendBytesToPrinter(SelectedPrinterDriver, pHeaderBytes, 8)
+                Marshal.FreeCoTaskMem(pHeaderBytes)
             ElseIf UCase(FileExtension) = "SFP" Or UCase(FileExtension) = "SFL" Then
                 ' getid holds the setup without the unprotect command, so that goes first.
                 If ProtectModule(0) <> 0 Then
                     RawPrinterHelper.SendStringToPrinter(SelectedPrinterDriver, STX & "Kp" & UCase(ModuleIdent.Text) & "0" & DMXCR)
                 End If
-                Dim pDevMode5 As IntPtr = Marshal.AllocCoTaskMem(16)
-                Marshal.Copy(getid, 0, pDevMode5, 16)
-                serial_returnvals = RawPrinterHelper.SendBytesToPrinter(SelectedPrinterDriver, pDevMode5, 16)
-                Marshal.FreeCoTaskMem(pDevMode5)
+                Dim pHeaderBytes As IntPtr = Marshal.AllocCoTaskMem(16)
+                Marshal.Copy(getid, 0, pHeaderBytes, 16)
+                serial_returnvals = RawPrinterHelper.SendBytesToPrinter(SelectedPrinterDriver, pHeaderBytes, 16)
+                Marshal.FreeCoTaskMem(pHeaderBytes)
             End If
         Else
             If selectedport = "LPT" Then
@@ -366,8 +366,8 @@ Public Class fontload
         fsize = filelength
         Dim Security_Attributes As SECURITY_ATTRIBUTES
         ' &H40000000 is GENERIC_WRITE, 2 is FILE_SHARE_WRITE and 3 is OPEN_EXISTING.
-        hPort = CreateFile(LPTPORT, &H40000000, 2, Security_Attributes, 3, 0, 0)
-        Dim ptrarg As New IntPtr(CInt(hPort))
+        hPort = CreateFile(LPTPORT, GENERIC_WRITE, FILE_SHARE_WRITE, Security_Attributes, OPEN_EXISTING, 0, 0)
+        Dim ptrarg As New IntPtr(hPort)
         ' The stream does not own the handle, so closing it leaves hPort open. CloseHandle below
         ' releases it, also after a port error.
         Try

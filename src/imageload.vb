@@ -92,8 +92,8 @@ Public Class imageload
     Private Sub StoreImage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StoreImage.Click
         ' Only one of these two threads is started, chosen by selectedport; with a printer driver
         ' selected neither runs and the file is sent synchronously.
-        Dim StopSerialSend As New System.Threading.Thread(AddressOf Sending_Serial)
-        Dim StopParallelSend As New System.Threading.Thread(AddressOf Sending_Parallel)
+        Dim SerialSendThread As New System.Threading.Thread(AddressOf Sending_Serial)
+        Dim ParallelSendThread As New System.Threading.Thread(AddressOf Sending_Parallel)
         Dim finfo As System.IO.FileInfo ' to check file size
         Dim ByteArrayFile() As Byte 'array to store bytes for file
         Dim sendoutfilename As String 'file name to be send
@@ -162,11 +162,11 @@ Public Class imageload
             RawPrinterHelper.SendFileToPrinter(SelectedPrinterDriver, ImageFileName)
             SendImage.Hide()
         ElseIf selectedport = "LPT" Then
-            StopParallelSend.Name = "Sending File"
-            StopParallelSend.Start()
+            ParallelSendThread.Name = "Sending File"
+            ParallelSendThread.Start()
         ElseIf selectedport = "COM" Then
-            StopSerialSend.Name = "Sending File"
-            StopSerialSend.Start()
+            SerialSendThread.Name = "Sending File"
+            SerialSendThread.Start()
         End If
         'If module is protected then re-write the protect command
         If UCase(ModuleIdent.Text) = "Y" Then
@@ -180,31 +180,31 @@ Public Class imageload
                 RawPrinterHelper.SendStringToPrinter(SelectedPrinterDriver, PtrSetup)
             End If
         End If
-        If Not StopSerialSend.IsAlive And Not StopParallelSend.IsAlive Then Enabled = True
+        If Not SerialSendThread.IsAlive And Not ParallelSendThread.IsAlive Then Enabled = True
     End Sub
     Private Sub Sending_Serial()
-        Dim filesize, readbytes, len1, i, J As Integer
+        Dim filesize, readbytes, len1, i, numiterations As Integer
         Dim ByteArray() As Byte
         Dim fs As New System.IO.FileStream(ImageFileName, System.IO.FileMode.Open, System.IO.FileAccess.Read)
 
         Dim r As New System.IO.BinaryReader(fs)
-        Dim LG As Integer
+        Dim filelength As Integer
         Dim fillarray() As Byte
 
         readbytes = 16
         len1 = 0
 
-        LG = FileLen(ImageFileName)
-        filesize = LG
+        filelength = FileLen(ImageFileName)
+        filesize = filelength
 
         ' This sets the number of progress steps. CInt rounds, so 1000 bytes gives 62.5, which
         ' becomes 62, although 63 chunks are sent.
-        J = CInt(LG / readbytes)
+        numiterations = CInt(filelength / readbytes)
         ' The progress form is updated and hidden on its own thread (Mono's painting is not thread-safe).
-        SendImage.BeginInvoke(New MethodInvoker(Sub() SendImage.ProgressBar1.Maximum = J))
+        SendImage.BeginInvoke(New MethodInvoker(Sub() SendImage.ProgressBar1.Maximum = numiterations))
 
         ReDim ByteArray(readbytes - 1)
-        fillarray = r.ReadBytes(LG)
+        fillarray = r.ReadBytes(filelength)
         r.Close()
 
         ' The file goes out in 16-byte chunks, e.g. 40 bytes as 16, 16, 8. A remainder of exactly
@@ -238,15 +238,15 @@ Public Class imageload
         send_cancelled = False
     End Sub
     Private Sub Sending_Parallel()
-        Dim filesize, readbytes, len1, i, J As Integer
+        Dim filesize, readbytes, len1, i, numiterations As Integer
         Dim ByteArray() As Byte
         Dim fs As New System.IO.FileStream(ImageFileName, System.IO.FileMode.Open, System.IO.FileAccess.Read)
-        Dim dwWritten As IntPtr
+        Dim portHandle As IntPtr
         Dim fsobj As System.IO.FileStream
         Dim w As System.IO.BinaryWriter
         Dim lpSecAttributes As SECURITY_ATTRIBUTES
         Dim r As New System.IO.BinaryReader(fs)
-        Dim LG As Integer
+        Dim filelength As Integer
         Dim fillarray() As Byte
 
         readbytes = 16
@@ -254,22 +254,22 @@ Public Class imageload
 
         filesize = SendFilesize
 
-        LG = FileLen(ImageFileName)
-        filesize = LG
+        filelength = FileLen(ImageFileName)
+        filesize = filelength
         'This code has to open the file each time because of the spider code to try 
         'and get a printer to come on line in the ResetPrinter Subroutine
-        hPort = CreateFile(LPTPORT, &H40000000, 2, lpSecAttributes, 3, 0, 0)
-        dwWritten = New IntPtr(hPort)
+        hPort = CreateFile(LPTPORT, GENERIC_WRITE, FILE_SHARE_WRITE, lpSecAttributes, OPEN_EXISTING, 0, 0)
+        portHandle = New IntPtr(hPort)
         ' ownsHandle is False, so closing fsobj does not release hPort. That is why CloseHandle is
         ' called after the streams are closed, or after a port error.
         Try
-            fsobj = New System.IO.FileStream(dwWritten, System.IO.FileAccess.Write, False)
+            fsobj = New System.IO.FileStream(portHandle, System.IO.FileAccess.Write, False)
             w = New System.IO.BinaryWriter(fsobj)
-            J = CInt(LG / readbytes)
-            SendImage.BeginInvoke(New MethodInvoker(Sub() SendImage.ProgressBar1.Maximum = J))
+            numiterations = CInt(filelength / readbytes)
+            SendImage.BeginInvoke(New MethodInvoker(Sub() SendImage.ProgressBar1.Maximum = numiterations))
 
             ReDim ByteArray(readbytes - 1)
-            fillarray = r.ReadBytes(LG)
+            fillarray = r.ReadBytes(filelength)
             r.Close()
 
             While filesize > 0 And send_cancelled = False

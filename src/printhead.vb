@@ -190,7 +190,7 @@ Public Class printhead
                     If Not ReadError Then
                         If PtrResponseString = "" Then
                             MsgBox("Error communicating with printer." & vbCrLf & "Check printer parallel port is set to bi-directional and" & vbCrLf & _
-                                      "Check connection and try again.", 16, SOLDANEXMsgBoxTitle)
+                                      "Check connection and try again.", MsgBoxStyle.Critical, SOLDANEXMsgBoxTitle)
                             ReadError = True
                             Me.Cursor = Cursors.Arrow
 
@@ -199,7 +199,7 @@ Public Class printhead
                     End If
                 Catch ex As Exception
                     MsgBox("Error communicating with printer." & vbCrLf & "Check printer parallel port is set to bi-directional and" & vbCrLf & _
-                           "Check connection and try again.", 16, SOLDANEXMsgBoxTitle)
+                           "Check connection and try again.", MsgBoxStyle.Critical, SOLDANEXMsgBoxTitle)
                     ReadError = True
                     Me.Cursor = Cursors.Arrow
                     Exit Sub
@@ -296,8 +296,7 @@ Public Class printhead
                 ' file.
                 hPort1 = CreateFile(LPTPORT, GENERIC_WRITE, FILE_SHARE_WRITE, SecAttr, OPEN_EXISTING, 0, 0)
 
-                Dim ptrToFile As IntPtr = New IntPtr(hPort1)
-                Dim printerHandle As IntPtr = ptrToFile
+                Dim printerHandle As IntPtr = New IntPtr(hPort1)
 
                 ' ownsHandle is False, so closing the stream leaves hPort1 open. The CloseHandle
                 ' in Finally releases it on both the success and the error path.
@@ -319,7 +318,7 @@ Public Class printhead
             Catch ex As Exception
                 'An error occurred 
                 MsgBox("Error communicating with printer." & vbCrLf & "Check printer parallel port is set to bi-directional and" & vbCrLf & _
-                           "Check connection and try again.", 16, SOLDANEXMsgBoxTitle)
+                           "Check connection and try again.", MsgBoxStyle.Critical, SOLDANEXMsgBoxTitle)
                 ReadError = True
 
                 Exit Function
@@ -342,15 +341,14 @@ Public Class printhead
 
                 hPort2 = CreateFile(LPTPORT, GENERIC_READ, FILE_SHARE_READ, SecAttr, OPEN_EXISTING, 0, 0)
 
-                Dim ptrToFile As IntPtr = New IntPtr(hPort2)
-                Dim printerHandle As IntPtr = ptrToFile
+                Dim printerHandle As IntPtr = New IntPtr(hPort2)
 
                 Dim myread As New FileStream(printerHandle, FileAccess.Read, False)
                 Dim inbin As BinaryReader = New BinaryReader _
                    (myread)
                 ' ReadBytes returns at most 3500 bytes, and fewer when the stream ends. An empty
                 ' reply gives a zero-length array.
-                buffer = inbin.ReadBytes(CInt(3500))
+                buffer = inbin.ReadBytes(3500)
                 inbin.Close()
                 myread.Close()
                 'Close the port
@@ -392,8 +390,7 @@ Public Class printhead
 
             'Define a file handle for reading from the parallel port 
 
-            Dim ptrToFile As IntPtr = New IntPtr(hPort2)
-            Dim printerHandle As IntPtr = ptrToFile
+            Dim printerHandle As IntPtr = New IntPtr(hPort2)
 
             ' As in QueryPrinter, the stream does not own the handle. The CloseHandle after the
             ' Try releases it even when reading throws.
@@ -402,7 +399,7 @@ Public Class printhead
                (myread)
             ' The bytes read here are dropped. The point is to empty the port's pending data so it
             ' is not taken as the next reply.
-            buffer = inbin.ReadBytes(CInt(3000))
+            buffer = inbin.ReadBytes(3000)
             inbin.Close()
             myread.Close()
             'Close the port
@@ -530,7 +527,7 @@ Public Class printhead
                     If Not ReadError Then
                         If PtrResponseString = "" Then
                             MsgBox("Error communicating with printer." & vbCrLf & "Check printer parallel port is set to bi-directional and" & vbCrLf & _
-                                      "Check connection and try again.", 16, SOLDANEXMsgBoxTitle)
+                                      "Check connection and try again.", MsgBoxStyle.Critical, SOLDANEXMsgBoxTitle)
                             ReadError = True
                             Me.Cursor = Cursors.Arrow
                         End If
@@ -538,7 +535,7 @@ Public Class printhead
 
                 Catch ex As Exception
                     MsgBox("Error communicating with printer." & vbCrLf & "Check printer parallel port is set to bi-directional and" & vbCrLf & _
-                           "Check connection and try again.", 16, SOLDANEXMsgBoxTitle)
+                           "Check connection and try again.", MsgBoxStyle.Critical, SOLDANEXMsgBoxTitle)
                     ReadError = True
                     Me.Cursor = Cursors.Arrow
                 End Try
