@@ -394,7 +394,7 @@ Partial Public Class Form1
         ' The finished command is STX, "Kc", the settings each ending in ";", then the EM setting,
         ' then CR LF. EMPar is held back until here, so the emulation setting always comes after
         ' every other setting.
-        configurestring = STX & "Kc" & configurestring & EMPar & ChrW(13) & ChrW(10)
+        configurestring = STX & "Kc" & configurestring & EMPar & vbCrLf
 
     End Sub
 
@@ -462,7 +462,7 @@ Partial Public Class Form1
 
     Private Sub ParseConfigRegExp(ByVal ConfigResponse As String)
 
-        Dim drCount%, ConfigCount%, pCount%, foundprintkey%, halarray%
+        Dim languagesIndex%, directoryIndex%, headingIndex%, foundprintkey%, wlanIndex%
         Dim DirectoryResponse$
 
         ' The array is new, so element 0 is Nothing, which StrComp treats as empty, and the
@@ -475,8 +475,8 @@ Partial Public Class Form1
         ConfigLabel = ConfigResponse.Split(ChrW(13))
 
         ' Only the absence of iPH changes ToolBarButton8; nothing here makes it visible.
-        pCount = Array.IndexOf(ConfigLabel, ChrW(10) & "iPH:")
-        If pCount <> -1 Then
+        headingIndex = Array.IndexOf(ConfigLabel, ChrW(10) & "iPH:")
+        If headingIndex <> -1 Then
             ToolBarButton6.Visible = True
         Else
             ToolBarButton6.Visible = False
@@ -488,12 +488,12 @@ Partial Public Class Form1
             PrinterKey = Mid(ConfigLabel(foundprintkey + 1), 2)
         End If
 
-        pCount = Array.IndexOf(ConfigLabel, ChrW(10) & "NIC ADAPTER:")
+        headingIndex = Array.IndexOf(ConfigLabel, ChrW(10) & "NIC ADAPTER:")
 
         ' Without the NIC ADAPTER heading, networkvalid and the LAN controls are left as they
         ' were.
-        If pCount <> -1 Then
-            If StrComp(Mid(ConfigLabel(pCount + 1), 2), "NOT INSTALLED") = 0 Then
+        If headingIndex <> -1 Then
+            If StrComp(Mid(ConfigLabel(headingIndex + 1), 2), "NOT INSTALLED") = 0 Then
                 networkvalid = False
                 LANConfigList.Visible = False
                 LANConfig.Visible = False
@@ -504,9 +504,9 @@ Partial Public Class Form1
             End If
         End If
 
-        halarray = Array.IndexOf(ConfigLabel, ChrW(10) & "WLAN:")
-        If halarray <> -1 Then
-            If StrComp(Mid(ConfigLabel(halarray + 1), 2), "MODE:") = 0 Then
+        wlanIndex = Array.IndexOf(ConfigLabel, ChrW(10) & "WLAN:")
+        If wlanIndex <> -1 Then
+            If StrComp(Mid(ConfigLabel(wlanIndex + 1), 2), "MODE:") = 0 Then
                 WirelessDetected = True
             Else
                 WirelessDetected = False
@@ -518,15 +518,15 @@ Partial Public Class Form1
         If StrComp(PrinterLanguages(0), "") = 0 Then
 
             PrinterLanguagesCount = 1
-            drCount = Array.IndexOf(ConfigLabel, ChrW(10) & "OPTIONAL LANGUAGES:")
-            If drCount <> -1 Then
+            languagesIndex = Array.IndexOf(ConfigLabel, ChrW(10) & "OPTIONAL LANGUAGES:")
+            If languagesIndex <> -1 Then
                 ' Languages are read line by line after the heading until a line has
                 ' "CONFIGURATION" at characters 3 to 15 or starts with "NONE".
-                Do While StrComp(Mid(ConfigLabel(drCount + PrinterLanguagesCount), 3, 13), "CONFIGURATION") <> 0
-                    If StrComp(Mid(ConfigLabel(drCount + PrinterLanguagesCount), 2, 4), "NONE") = 0 Then
+                Do While StrComp(Mid(ConfigLabel(languagesIndex + PrinterLanguagesCount), 3, 13), "CONFIGURATION") <> 0
+                    If StrComp(Mid(ConfigLabel(languagesIndex + PrinterLanguagesCount), 2, 4), "NONE") = 0 Then
                         Exit Do
                     End If
-                    PrinterLanguages(PrinterLanguagesCount - 1) = Mid(ConfigLabel(drCount + PrinterLanguagesCount), 2)
+                    PrinterLanguages(PrinterLanguagesCount - 1) = Mid(ConfigLabel(languagesIndex + PrinterLanguagesCount), 2)
                     PrinterLanguagesCount = PrinterLanguagesCount + 1
                 Loop
             End If
@@ -539,12 +539,12 @@ Partial Public Class Form1
             PrinterLanguagesCount = PrinterLanguages.Length - 1
         End If
 
-        ConfigCount = Array.IndexOf(ConfigLabel, ChrW(10) & "DIRECTORY:")
+        directoryIndex = Array.IndexOf(ConfigLabel, ChrW(10) & "DIRECTORY:")
 
         ' This is read before the -1 check. With the heading absent it reads the first line, which
         ' the check then ignores. A letter other than A or D leaves ModuleTypes unchanged.
-        DirectoryResponse = Mid(ConfigLabel(ConfigCount + 1), 2, 1)
-        If ConfigCount <> -1 Then
+        DirectoryResponse = Mid(ConfigLabel(directoryIndex + 1), 2, 1)
+        If directoryIndex <> -1 Then
             If StrComp(DirectoryResponse, "A") = 0 Then
                 ModuleTypes = True
             ElseIf StrComp(DirectoryResponse, "D") = 0 Then
@@ -610,10 +610,7 @@ Partial Public Class Form1
             Try
                 hPort1 = CreateFile(LPTPORT, GENERIC_WRITE, FILE_SHARE_WRITE, sa, OPEN_EXISTING, 0, 0)
 
-                Dim hpp As New IntPtr(hPort1)
-
-                Dim hiPort1 As IntPtr
-                hiPort1 = hpp
+                Dim hiPort1 As New IntPtr(hPort1)
 
                 ' ownsHandle is False, so closing the stream leaves the handle open. CloseHandle
                 ' in Finally releases it, even after a failure.
@@ -643,10 +640,7 @@ Partial Public Class Form1
             Try
                 hPort2 = CreateFile(LPTPORT, GENERIC_READ, FILE_SHARE_READ, sa, OPEN_EXISTING, 0, 0)
 
-                Dim hp2 As New IntPtr(hPort2)
-
-                Dim hiPort2 As IntPtr
-                hiPort2 = hp2
+                Dim hiPort2 As New IntPtr(hPort2)
 
                 Dim fs As New System.IO.FileStream(hiPort2, IO.FileAccess.Read, False)
                 Dim sr As New System.IO.BinaryReader(fs)
@@ -691,10 +685,7 @@ Partial Public Class Form1
         Try
             hPort2 = CreateFile(LPTPORT, GENERIC_READ, FILE_SHARE_READ, sa, OPEN_EXISTING, 0, 0)
 
-            Dim hp As New IntPtr(hPort2)
-
-            Dim hiPort As IntPtr
-            hiPort = hp
+            Dim hiPort As New IntPtr(hPort2)
 
             Dim fs As New System.IO.FileStream(hiPort, IO.FileAccess.Read, False)
             Dim sr As New System.IO.BinaryReader(fs)

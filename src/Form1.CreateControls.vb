@@ -26,7 +26,7 @@ Partial Public Class Form1
         ' fixed at 200 entries.
         Dim pn(mnemonic_count) As ComboBox
         Dim ctlip(mnemonic_count) As ctlIPAddress
-        Dim Label1(mnemonic_count) As Label
+        Dim captionLabels(mnemonic_count) As Label
         Dim pna(mnemonic_count) As NumericUpDown
         Dim pnt0(200) As TextBox
         Dim padval As String
@@ -125,34 +125,34 @@ Partial Public Class Form1
                 ' before these tests.
                 If MnemonicData(counter).ControlType = "List" And MnemonicFound Then
 
-                    Label1(counter) = New Label
-                    Label1(counter).Size = New System.Drawing.Size(lblWidth, ctlHeight)
-                    Label1(counter).Font = New Font("Microsoft Sans Serif", 10, FontStyle.Regular)
+                    captionLabels(counter) = New Label
+                    captionLabels(counter).Size = New System.Drawing.Size(lblWidth, ctlHeight)
+                    captionLabels(counter).Font = New Font("Microsoft Sans Serif", 10, FontStyle.Regular)
 
                     'Set label values based on tab
                     Select Case MnemonicData(counter).ConfigArea
                         Case "MediaBasic"
-                            Label1(counter).Location = New System.Drawing.Point(xPos, 5 + rowheight * m)
-                            MediaTab.Controls.Add(Label1(counter))
+                            captionLabels(counter).Location = New System.Drawing.Point(xPos, 5 + rowheight * m)
+                            MediaTab.Controls.Add(captionLabels(counter))
                         Case "LabelSense"
-                            Label1(counter).Location = New System.Drawing.Point(xPos, 5 + rowheight * p)
-                            Panel1.Controls.Add(Label1(counter))
+                            captionLabels(counter).Location = New System.Drawing.Point(xPos, 5 + rowheight * p)
+                            Panel1.Controls.Add(captionLabels(counter))
                         Case "Print"
-                            Label1(counter).Location = New System.Drawing.Point(xPos, 5 + rowheight * prt)
-                            PrintTab.Controls.Add(Label1(counter))
+                            captionLabels(counter).Location = New System.Drawing.Point(xPos, 5 + rowheight * prt)
+                            PrintTab.Controls.Add(captionLabels(counter))
                         Case "Comms"
-                            Label1(counter).Location = New System.Drawing.Point(xPos, commOffset + 5 + rowheight * com)
-                            CommTab.Controls.Add(Label1(counter))
+                            captionLabels(counter).Location = New System.Drawing.Point(xPos, commOffset + 5 + rowheight * com)
+                            CommTab.Controls.Add(captionLabels(counter))
                         Case "Options"
-                            Label1(counter).Location = New System.Drawing.Point(xPos, 5 + rowheight * op)
-                            OptionsTab.Controls.Add(Label1(counter))
+                            captionLabels(counter).Location = New System.Drawing.Point(xPos, 5 + rowheight * op)
+                            OptionsTab.Controls.Add(captionLabels(counter))
                         Case "Configuration"
-                            Label1(counter).Location = New System.Drawing.Point(xPos, 5 + rowheight * cfg)
-                            Configuration.Controls.Add(Label1(counter))
+                            captionLabels(counter).Location = New System.Drawing.Point(xPos, 5 + rowheight * cfg)
+                            Configuration.Controls.Add(captionLabels(counter))
                     End Select
 
                     'Set the text more accuratly than the size property
-                    Label1(counter).Text = MnemonicData(counter).MnemonicName
+                    captionLabels(counter).Text = MnemonicData(counter).MnemonicName
 
                     'Create a combo box for this command
                     pn(counter) = New ComboBox
@@ -399,33 +399,33 @@ Partial Public Class Form1
 
                     'Begin a section for controls of "Scroll" type ****************************************************************************
                 ElseIf MnemonicData(counter).ControlType = "Scroll" And MnemonicFound Then
-                    Label1(counter) = New Label
-                    Label1(counter).Size = New System.Drawing.Size(lblWidth, ctlHeight)
-                    Label1(counter).Font = New Font("Microsoft Sans Serif", 10, FontStyle.Regular)
+                    captionLabels(counter) = New Label
+                    captionLabels(counter).Size = New System.Drawing.Size(lblWidth, ctlHeight)
+                    captionLabels(counter).Font = New Font("Microsoft Sans Serif", 10, FontStyle.Regular)
 
                     'Set label values based on tab
                     Select Case MnemonicData(counter).ConfigArea
                         Case "MediaBasic"
-                            Label1(counter).Location = New System.Drawing.Point(xPos, 5 + rowheight * m)
-                            MediaTab.Controls.Add(Label1(counter))
+                            captionLabels(counter).Location = New System.Drawing.Point(xPos, 5 + rowheight * m)
+                            MediaTab.Controls.Add(captionLabels(counter))
                         Case "LabelSense"
-                            Label1(counter).Location = New System.Drawing.Point(xPos, 5 + rowheight * p)
-                            Panel1.Controls.Add(Label1(counter))
+                            captionLabels(counter).Location = New System.Drawing.Point(xPos, 5 + rowheight * p)
+                            Panel1.Controls.Add(captionLabels(counter))
                         Case "Print"
-                            Label1(counter).Location = New System.Drawing.Point(xPos, 5 + rowheight * prt)
-                            PrintTab.Controls.Add(Label1(counter))
+                            captionLabels(counter).Location = New System.Drawing.Point(xPos, 5 + rowheight * prt)
+                            PrintTab.Controls.Add(captionLabels(counter))
                         Case "Comms"
-                            Label1(counter).Location = New System.Drawing.Point(xPos, commOffset + 5 + rowheight * com)
-                            CommTab.Controls.Add(Label1(counter))
+                            captionLabels(counter).Location = New System.Drawing.Point(xPos, commOffset + 5 + rowheight * com)
+                            CommTab.Controls.Add(captionLabels(counter))
                         Case "Options"
-                            Label1(counter).Location = New System.Drawing.Point(xPos, 5 + rowheight * op)
-                            OptionsTab.Controls.Add(Label1(counter))
+                            captionLabels(counter).Location = New System.Drawing.Point(xPos, 5 + rowheight * op)
+                            OptionsTab.Controls.Add(captionLabels(counter))
                         Case "Configuration"
-                            Label1(counter).Location = New System.Drawing.Point(xPos, 5 + rowheight * cfg)
-                            Configuration.Controls.Add(Label1(counter))
+                            captionLabels(counter).Location = New System.Drawing.Point(xPos, 5 + rowheight * cfg)
+                            Configuration.Controls.Add(captionLabels(counter))
                     End Select
                     'set the text more accurately
-                    Label1(counter).Text = MnemonicData(counter).MnemonicName
+                    captionLabels(counter).Text = MnemonicData(counter).MnemonicName
 
                     pna(counter) = New NumericUpDown
                     pna(counter).Size = New System.Drawing.Size(colWidth, ctlHeight)
@@ -452,7 +452,7 @@ Partial Public Class Form1
 
                                     If RangesArray(l1).RangesUnits = "inch" Then
                                         If UnitsOfMeasure = "Imperial" Then
-                                            Label1(counter).Text = Label1(counter).Text + " (in)"
+                                            captionLabels(counter).Text = captionLabels(counter).Text + " (in)"
                                             pna(counter).Minimum = RangesArray(l1).MinRange
                                             ' LW takes its maximum from maxwidth instead of the
                                             ' table.
@@ -465,7 +465,7 @@ Partial Public Class Form1
                                             pna(counter).Increment = RangesArray(l1).StepRange
 
                                         ElseIf UnitsOfMeasure = "Metric" Then
-                                            Label1(counter).Text = Label1(counter).Text + " (mm)"
+                                            captionLabels(counter).Text = captionLabels(counter).Text + " (mm)"
                                             pna(counter).Minimum = RangesArray(l1).MinRange * 25.4
                                             If pna(counter).Name = "LW" Then
                                                 ' The label width limit comes from maxwidth rather
@@ -489,9 +489,9 @@ Partial Public Class Form1
                                         ' says in/sec in either unit.
                                         If RangesArray(l1).RangesUnits = "ips" Then
                                             If UnitsOfMeasure = "Imperial" Then
-                                                Label1(counter).Text = Label1(counter).Text + " (in/sec)"
+                                                captionLabels(counter).Text = captionLabels(counter).Text + " (in/sec)"
                                             ElseIf UnitsOfMeasure = "Metric" Then
-                                                Label1(counter).Text = Label1(counter).Text + " (in/sec)"
+                                                captionLabels(counter).Text = captionLabels(counter).Text + " (in/sec)"
                                             End If
                                         End If
                                         pna(counter).Minimum = RangesArray(l1).MinRange
@@ -538,12 +538,12 @@ Partial Public Class Form1
 
                                     If RangesArray(l1).RangesUnits = "inch" Then
                                         If UnitsOfMeasure = "Imperial" Then
-                                            Label1(counter).Text = Label1(counter).Text + " (in)"
+                                            captionLabels(counter).Text = captionLabels(counter).Text + " (in)"
                                             pna(counter).Minimum = RangesArray(l1).MinRange
                                             pna(counter).Maximum = RangesArray(l1).MaxRange
                                             pna(counter).DecimalPlaces = RangesArray(l1).DecimalPlaces
                                         ElseIf UnitsOfMeasure = "Metric" Then
-                                            Label1(counter).Text = Label1(counter).Text + " (mm)"
+                                            captionLabels(counter).Text = captionLabels(counter).Text + " (mm)"
                                             ' Unlike MediaBasic, this metric range is not rounded,
                                             ' and Increment below stays the StepRange from the
                                             ' table.
@@ -594,19 +594,19 @@ Partial Public Class Form1
                                     'Modify to adjust for metric values & for interval by user defined unitsOfMeasure
                                     If RangesArray(l1).RangesUnits = "inch" Then
                                         If UnitsOfMeasure = "Imperial" Then
-                                            Label1(counter).Text = Label1(counter).Text + " (in)"
+                                            captionLabels(counter).Text = captionLabels(counter).Text + " (in)"
                                             pna(counter).Minimum = RangesArray(l1).MinRange
                                             pna(counter).Maximum = RangesArray(l1).MaxRange
                                             pna(counter).DecimalPlaces = RangesArray(l1).DecimalPlaces
                                         ElseIf UnitsOfMeasure = "Metric" Then
-                                            Label1(counter).Text = Label1(counter).Text + " (mm)"
+                                            captionLabels(counter).Text = captionLabels(counter).Text + " (mm)"
                                             pna(counter).Minimum = RangesArray(l1).MinRange * 25.4
                                             pna(counter).Maximum = RangesArray(l1).MaxRange * 25.4
                                             pna(counter).DecimalPlaces = RangesArray(l1).DecimalPlaces - 1
                                         End If
                                     ElseIf RangesArray(l1).RangesUnits = "ips" Then
                                         If UnitsOfMeasure = "Imperial" Then
-                                            Label1(counter).Text = Label1(counter).Text + " (in/sec)"
+                                            captionLabels(counter).Text = captionLabels(counter).Text + " (in/sec)"
                                             ' the maximum print speed must change for S classes
                                             If pna(counter).Name = "pS" Then
                                                 ' Speed limits come from
@@ -645,7 +645,7 @@ Partial Public Class Form1
                                                 pna(counter).Minimum = 4
                                             End If
                                         ElseIf UnitsOfMeasure = "Metric" Then
-                                            Label1(counter).Text = Label1(counter).Text + " (mm/sec)"
+                                            captionLabels(counter).Text = captionLabels(counter).Text + " (mm/sec)"
                                             If pna(counter).Name = "pS" Then
                                                 ' Metric speed limits are rounded to whole mm/sec.
                                                 ' Example: 6 in/sec × 25.4 = 152.4, giving 152.
@@ -693,7 +693,7 @@ Partial Public Class Form1
                                         pna(counter).Maximum = 9.99
                                         pna(counter).DecimalPlaces = 2
                                         pna(counter).Increment = 0.01
-                                        Label1(counter).Text = "Cut/Tear Position (in)"
+                                        captionLabels(counter).Text = "Cut/Tear Position (in)"
                                     End If
 
                                     ' CA on S types is symmetric around zero, ±2.55 in 0.01 steps,
@@ -703,7 +703,7 @@ Partial Public Class Form1
                                         pna(counter).Minimum = -2.55
                                         pna(counter).DecimalPlaces = 2
                                         pna(counter).Increment = 0.01
-                                        Label1(counter).Text = Label1(counter).Text + " (in)"
+                                        captionLabels(counter).Text = captionLabels(counter).Text + " (in)"
                                     End If
                                 End If
                                 l1 = l1 + 1
@@ -723,7 +723,7 @@ Partial Public Class Form1
                             ' mm/sec limits.
                             If (pna(counter).Name = "pS" Or pna(counter).Name = "FS" Or pna(counter).Name = "SS" _
                                     Or pna(counter).Name = "BS") And UnitsOfMeasure = "Metric" Then
-                                varval = CDec(Math.Round(CDec(varval / 10) * 25.4))
+                                varval = CDec(Math.Round(varval / 10 * 25.4))
                             End If
                             ' Print clamps at both ends. NumericUpDown.Value throws when given a
                             ' value outside Minimum..Maximum, and that exception would end the
@@ -748,12 +748,12 @@ Partial Public Class Form1
 
                                     If RangesArray(l1).RangesUnits = "inch" Then
                                         If UnitsOfMeasure = "Imperial" Then
-                                            Label1(counter).Text = Label1(counter).Text + " (in)"
+                                            captionLabels(counter).Text = captionLabels(counter).Text + " (in)"
                                             pna(counter).Minimum = RangesArray(l1).MinRange
                                             pna(counter).Maximum = RangesArray(l1).MaxRange
                                             pna(counter).DecimalPlaces = RangesArray(l1).DecimalPlaces
                                         ElseIf UnitsOfMeasure = "Metric" Then
-                                            Label1(counter).Text = Label1(counter).Text + " (mm)"
+                                            captionLabels(counter).Text = captionLabels(counter).Text + " (mm)"
                                             pna(counter).Minimum = RangesArray(l1).MinRange * 25.4
                                             pna(counter).Maximum = RangesArray(l1).MaxRange * 25.4
                                             pna(counter).DecimalPlaces = RangesArray(l1).DecimalPlaces - 1
@@ -800,12 +800,12 @@ Partial Public Class Form1
                                     End If
                                     If RangesArray(l1).RangesUnits = "inch" Then
                                         If UnitsOfMeasure = "Imperial" Then
-                                            Label1(counter).Text = Label1(counter).Text + " (in)"
+                                            captionLabels(counter).Text = captionLabels(counter).Text + " (in)"
                                             pna(counter).Minimum = RangesArray(l1).MinRange
                                             pna(counter).Maximum = RangesArray(l1).MaxRange
                                             pna(counter).DecimalPlaces = RangesArray(l1).DecimalPlaces
                                         ElseIf UnitsOfMeasure = "Metric" Then
-                                            Label1(counter).Text = Label1(counter).Text + " (mm)"
+                                            captionLabels(counter).Text = captionLabels(counter).Text + " (mm)"
                                             pna(counter).Minimum = RangesArray(l1).MinRange * 25.4
                                             pna(counter).Maximum = RangesArray(l1).MaxRange * 25.4
                                             pna(counter).DecimalPlaces = RangesArray(l1).DecimalPlaces - 1
@@ -861,12 +861,12 @@ Partial Public Class Form1
 
                                     If RangesArray(l1).RangesUnits = "inch" Then
                                         If UnitsOfMeasure = "Imperial" Then
-                                            Label1(counter).Text = Label1(counter).Text + " (in)"
+                                            captionLabels(counter).Text = captionLabels(counter).Text + " (in)"
                                             pna(counter).Minimum = RangesArray(l1).MinRange
                                             pna(counter).Maximum = RangesArray(l1).MaxRange
                                             pna(counter).DecimalPlaces = RangesArray(l1).DecimalPlaces
                                         ElseIf UnitsOfMeasure = "Metric" Then
-                                            Label1(counter).Text = Label1(counter).Text + " (mm)"
+                                            captionLabels(counter).Text = captionLabels(counter).Text + " (mm)"
                                             pna(counter).Minimum = RangesArray(l1).MinRange * 25.4
                                             pna(counter).Maximum = RangesArray(l1).MaxRange * 25.4
                                             pna(counter).DecimalPlaces = RangesArray(l1).DecimalPlaces - 1
@@ -944,35 +944,35 @@ Partial Public Class Form1
 
                     'IP Address Mnemonic
                 ElseIf MnemonicData(counter).ControlType = "IPAddress" And MnemonicFound Then
-                    Label1(counter) = New Label
-                    Label1(counter).Size = New System.Drawing.Size(lblWidth, ctlHeight)
-                    Label1(counter).Font = New Font("Microsoft Sans Serif", 10, FontStyle.Regular)
+                    captionLabels(counter) = New Label
+                    captionLabels(counter).Size = New System.Drawing.Size(lblWidth, ctlHeight)
+                    captionLabels(counter).Font = New Font("Microsoft Sans Serif", 10, FontStyle.Regular)
 
                     Select Case MnemonicData(counter).ConfigArea
                         Case "MediaBasic"
-                            Label1(counter).Location = New System.Drawing.Point(xPos, 5 + rowheight * m)
-                            MediaTab.Controls.Add(Label1(counter))
+                            captionLabels(counter).Location = New System.Drawing.Point(xPos, 5 + rowheight * m)
+                            MediaTab.Controls.Add(captionLabels(counter))
                         Case "LabelSense"
-                            Label1(counter).Location = New System.Drawing.Point(xPos, 5 + rowheight * p)
-                            Panel1.Controls.Add(Label1(counter))
+                            captionLabels(counter).Location = New System.Drawing.Point(xPos, 5 + rowheight * p)
+                            Panel1.Controls.Add(captionLabels(counter))
                         Case "Print"
-                            Label1(counter).Location = New System.Drawing.Point(xPos, 5 + rowheight * prt)
-                            PrintTab.Controls.Add(Label1(counter))
+                            captionLabels(counter).Location = New System.Drawing.Point(xPos, 5 + rowheight * prt)
+                            PrintTab.Controls.Add(captionLabels(counter))
                         Case "Comms"
                             ' rowPos is set only in the Comms case. The address box below uses it,
                             ' is always added to CommTab and always advances com.
                             rowPos = commOffset + 5 + rowheight * com
-                            Label1(counter).Location = New System.Drawing.Point(xPos, commOffset + 5 + rowheight * com)
-                            CommTab.Controls.Add(Label1(counter))
+                            captionLabels(counter).Location = New System.Drawing.Point(xPos, commOffset + 5 + rowheight * com)
+                            CommTab.Controls.Add(captionLabels(counter))
                         Case "Options"
-                            Label1(counter).Location = New System.Drawing.Point(xPos, 5 + rowheight * op)
-                            OptionsTab.Controls.Add(Label1(counter))
+                            captionLabels(counter).Location = New System.Drawing.Point(xPos, 5 + rowheight * op)
+                            OptionsTab.Controls.Add(captionLabels(counter))
                         Case "Configuration"
-                            Label1(counter).Location = New System.Drawing.Point(xPos, 5 + rowheight * cfg)
-                            Configuration.Controls.Add(Label1(counter))
+                            captionLabels(counter).Location = New System.Drawing.Point(xPos, 5 + rowheight * cfg)
+                            Configuration.Controls.Add(captionLabels(counter))
                     End Select
                     'set the text more accurately
-                    Label1(counter).Text = MnemonicData(counter).MnemonicName
+                    captionLabels(counter).Text = MnemonicData(counter).MnemonicName
 
                     ctlip(counter) = New ctlIPAddress
 
@@ -1005,34 +1005,34 @@ Partial Public Class Form1
 
 
                 ElseIf MnemonicData(counter).ControlType = "Text" And MnemonicFound Then
-                    Label1(counter) = New Label
-                    Label1(counter).Size = New System.Drawing.Size(lblWidth, ctlHeight)
-                    Label1(counter).Font = New Font("Microsoft Sans Serif", 10, FontStyle.Regular)
+                    captionLabels(counter) = New Label
+                    captionLabels(counter).Size = New System.Drawing.Size(lblWidth, ctlHeight)
+                    captionLabels(counter).Font = New Font("Microsoft Sans Serif", 10, FontStyle.Regular)
 
                     Select Case MnemonicData(counter).ConfigArea
                         Case "MediaBasic"
-                            Label1(counter).Location = New System.Drawing.Point(xPos, 5 + rowheight * m)
-                            MediaTab.Controls.Add(Label1(counter))
+                            captionLabels(counter).Location = New System.Drawing.Point(xPos, 5 + rowheight * m)
+                            MediaTab.Controls.Add(captionLabels(counter))
                         Case "LabelSense"
-                            Label1(counter).Location = New System.Drawing.Point(xPos, 5 + rowheight * p)
-                            Panel1.Controls.Add(Label1(counter))
+                            captionLabels(counter).Location = New System.Drawing.Point(xPos, 5 + rowheight * p)
+                            Panel1.Controls.Add(captionLabels(counter))
                         Case "Print"
-                            Label1(counter).Location = New System.Drawing.Point(xPos, 5 + rowheight * prt)
-                            PrintTab.Controls.Add(Label1(counter))
+                            captionLabels(counter).Location = New System.Drawing.Point(xPos, 5 + rowheight * prt)
+                            PrintTab.Controls.Add(captionLabels(counter))
                         Case "Comms"
                             rowPos = commOffset + 5 + rowheight * com
-                            Label1(counter).Location = New System.Drawing.Point(xPos, commOffset + 5 + rowheight * com)
-                            CommTab.Controls.Add(Label1(counter))
+                            captionLabels(counter).Location = New System.Drawing.Point(xPos, commOffset + 5 + rowheight * com)
+                            CommTab.Controls.Add(captionLabels(counter))
                         Case "Options"
-                            Label1(counter).Location = New System.Drawing.Point(xPos, 5 + rowheight * op)
-                            OptionsTab.Controls.Add(Label1(counter))
+                            captionLabels(counter).Location = New System.Drawing.Point(xPos, 5 + rowheight * op)
+                            OptionsTab.Controls.Add(captionLabels(counter))
                         Case "Configuration"
-                            Label1(counter).Location = New System.Drawing.Point(xPos, 5 + rowheight * cfg)
-                            Configuration.Controls.Add(Label1(counter))
+                            captionLabels(counter).Location = New System.Drawing.Point(xPos, 5 + rowheight * cfg)
+                            Configuration.Controls.Add(captionLabels(counter))
                     End Select
 
                     'Set the text more accurately
-                    Label1(counter).Text = MnemonicData(counter).MnemonicName
+                    captionLabels(counter).Text = MnemonicData(counter).MnemonicName
                     pnt0(counter) = New TextBox
 
                     'Set textbox size and location
@@ -1117,7 +1117,7 @@ Partial Public Class Form1
             ' The Try wraps the whole loop, so the first exception stops control creation for all
             ' later mnemonics. The message shows the command text c and the label of the mnemonic
             ' at the current counter.
-            MsgBox("Invalid Property -> " + c + vbCrLf + "for " + Label1(counter).Text + " on" + vbCrLf + "Printer Model = " + PrinterModel + vbCrLf + "Contact Mirovan-ZallaDex Technical Support", MsgBoxStyle.Critical)
+            MsgBox("Invalid Property -> " + c + vbCrLf + "for " + captionLabels(counter).Text + " on" + vbCrLf + "Printer Model = " + PrinterModel + vbCrLf + "Contact Mirovan-ZallaDex Technical Support", MsgBoxStyle.Critical)
         End Try
     End Sub
 

@@ -53,16 +53,16 @@ Partial Public Class Form1
         If nameBox.Text <> savedvalue1 Then
             ' The message is chosen from the first three letters of the control name. Pre-shared
             ' key boxes start with WSP and password boxes with WSL.
-            If Mid(CType(sender, Control).Name, 1, 3) = "WSP" Then
+            If Mid(nameBox.Name, 1, 3) = "WSP" Then
                 msgstring = "Pre-Shared keys do not match. Please re-enter"
-            ElseIf Mid(CType(sender, Control).Name, 1, 3) = "WSL" Then
+            ElseIf Mid(nameBox.Name, 1, 3) = "WSL" Then
                 msgstring = "Passwords do not match. Please re-enter"
             End If
             MsgBox(msgstring, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical)
             ' Only the second entry is cleared. The saved first entry stays for the next
             ' comparison.
             nameBox.Text = ""
-            CType(sender, Control).Focus()
+            nameBox.Focus()
         End If
     End Sub
     '----------------- function that checks that only hexadecimal characters are entered ----
@@ -81,7 +81,7 @@ Partial Public Class Form1
             ' time at the end of the text.
             LastChar = CType(Mid$(nameBox.Text, RightChar, 1), Char)
             IsMatchedVal = AcceptableChars.IsMatch(LastChar)
-            If IsMatchedVal = 0 Then
+            If IsMatchedVal = False Then
                 MsgBox("Invalid character", MsgBoxStyle.OkOnly + MsgBoxStyle.Critical)
                 tempstring = nameBox.Text
                 ' TrimEnd removes every trailing copy of the bad character, so "AB!!" becomes

@@ -14,7 +14,7 @@ Partial Public Class Form1
 		Dim dbexists As Boolean
 		Dim ParameterList() As String
 		Dim mysize As System.Drawing.Size
-		Dim mc As Integer
+		Dim serialPortCount As Integer
 		Dim gd As Integer
 		multiplier = 0
 		myindex = 0
@@ -81,16 +81,16 @@ Partial Public Class Form1
 		' length;control codes, and parallel entries are name;control codes.
 		INIString = contents.Split(":")
 		Dim index As Integer
-		Dim size As Integer
-		Dim size3 As Integer
-		size = INIString.GetLength(0)
-		mc = SerialPortsList.GetLength(0)
-		size3 = ParallelPortsList.GetLength(0)
+		Dim iniEntryCount As Integer
+		Dim parallelPortCount As Integer
+		iniEntryCount = INIString.GetLength(0)
+		serialPortCount = SerialPortsList.GetLength(0)
+		parallelPortCount = ParallelPortsList.GetLength(0)
 		index = 0
 		' Only the INI name is upper-cased for the match, and the first matching entry wins
 		' because of Exit For.
-		For j = 0 To mc - 1 Step 1 'Loop through the Serial Port array
-			For index = 0 To size - 1 Step 1
+		For j = 0 To serialPortCount - 1 Step 1 'Loop through the Serial Port array
+			For index = 0 To iniEntryCount - 1 Step 1
 				ParameterList = INIString(index).Split(";")
 				If UCase(ParameterList(0)) = SerialPortsList(j).PortName Then
 					SerialPortsList(j).PortBaudRate = ParameterList(1)
@@ -101,8 +101,8 @@ Partial Public Class Form1
 			Next
 		Next
 		index = 0
-		For j = 0 To size3 - 1 Step 1 'Loop through the Parallel Port array
-			For index = 0 To size - 1 Step 1
+		For j = 0 To parallelPortCount - 1 Step 1 'Loop through the Parallel Port array
+			For index = 0 To iniEntryCount - 1 Step 1
 				ParameterList = INIString(index).Split(";")
 				If UCase(ParameterList(0)) = ParallelPortsList(j).PortName Then
 					ParallelPortsList(j).PortControlCodes = ParameterList(1)

@@ -19,7 +19,7 @@ Partial Public Class Form1
         Dim instance(2000) As PtrFileInfo
         Dim substring As String
         Dim flag As Boolean
-        Dim fscount, l, starty As Short
+        Dim fscount, l, labelleft As Short
         Dim startx, monum As Integer
         Dim str1, fstext() As String
         Dim tempbutton() As System.Windows.Forms.Label
@@ -68,7 +68,7 @@ Partial Public Class Form1
         startx = ListBox1.Left
         ' X of the free-space labels, 5% past ListBox1's right edge: Left 10 and Width 200 give
         ' 210 * 1.05 = 220.5, stored as 220 in the Short.
-        starty = (startx + monum) * 1.05
+        labelleft = (startx + monum) * 1.05
         ' The first label sits at 20% of the tab height, 60 for a 300-pixel tab, and each later
         ' one is 40 lower.
         currheight = 0.2 * tabheight
@@ -134,7 +134,7 @@ Partial Public Class Form1
                             tempbutton(fstextcount) = New System.Windows.Forms.Label
                             tempbutton(fstextcount).Name = "Module" & modulestr
                             tempbutton(fstextcount).BorderStyle = BorderStyle.Fixed3D
-                            tempbutton(fstextcount).Location = New System.Drawing.Point(starty, currheight)
+                            tempbutton(fstextcount).Location = New System.Drawing.Point(labelleft, currheight)
                             tempbutton(fstextcount).Size = New System.Drawing.Size(currwidth, heightoffset)
                             tempbutton(fstextcount).Font = New Font("Microsoft Sans Serif", 8, FontStyle.Regular)
 

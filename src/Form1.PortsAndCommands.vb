@@ -15,7 +15,7 @@ Partial Public Class Form1
 		Dim FoundPrinter As Boolean = False
 		Dim EndInd As Integer
 		Dim LastUsedPort As String
-		Dim Com1 As Integer
+		Dim ListRow As Integer
 
 		M = 0
 		J = 0
@@ -95,9 +95,9 @@ Partial Public Class Form1
 					If HWPorts(M).InUse = False Then ' if its a valid port and not in use, then list it as a selection
 						HostSelectedPort.Items.Add(HWPorts(M).HWPort)
 						PrinterListview.Items.Add(HWPorts(M).HWPort)
-						' Com1 counts list rows so far and is the row index used to add sub-items
+						' ListRow counts list rows so far and is the row index used to add sub-items
 						' below. Rows must be added in this order.
-						Com1 = Com1 + 1
+						ListRow = ListRow + 1
 						FoundPrinter = True
 
 					End If
@@ -151,19 +151,19 @@ Partial Public Class Form1
 		For M = 0 To InstalledPrinterList.GetLength(0) - 1
 			If InstalledPrinterList(M).ValidPort = True Then
 				PrinterListview.Items.Add(InstalledPrinterList(M).PrinterPort)
-				PrinterListview.Items(Com1).SubItems.Add(InstalledPrinterList(M).InstalledPrinterName)
+				PrinterListview.Items(ListRow).SubItems.Add(InstalledPrinterList(M).InstalledPrinterName)
 				' Printers that are not Mirovan drivers are shown in gray.
-				If InstalledPrinterList(M).IsMirovan = False Then PrinterListview.Items.Item(Com1).BackColor = Color.LightGray
-				Com1 = Com1 + 1
+				If InstalledPrinterList(M).IsMirovan = False Then PrinterListview.Items.Item(ListRow).BackColor = Color.LightGray
+				ListRow = ListRow + 1
 			End If
 		Next M
 
 		For M = 0 To InstalledPrinterList.GetLength(0) - 1
 			If InstalledPrinterList(M).ValidPort = False Then
 				PrinterListview.Items.Add(InstalledPrinterList(M).PrinterPort)
-				PrinterListview.Items(Com1).SubItems.Add(InstalledPrinterList(M).InstalledPrinterName)
-				If InstalledPrinterList(M).IsMirovan = False Then PrinterListview.Items.Item(Com1).BackColor = Color.LightGray
-				Com1 = Com1 + 1
+				PrinterListview.Items(ListRow).SubItems.Add(InstalledPrinterList(M).InstalledPrinterName)
+				If InstalledPrinterList(M).IsMirovan = False Then PrinterListview.Items.Item(ListRow).BackColor = Color.LightGray
+				ListRow = ListRow + 1
 			End If
 		Next M
 
@@ -203,8 +203,8 @@ Partial Public Class Form1
 	Private Sub TimeDate_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles TimeDate.Click
 		Dim month As Object
 		Dim dayofmonth As Object
-		Dim timevar As Object
-		Dim day As Object
+		Dim hourvar As Object
+		Dim minutevar As Object
 		Dim yearvar As Object
 		Dim jdate As String
 		Dim NowValue As Date
@@ -214,9 +214,8 @@ Partial Public Class Form1
 		' DatePart weekday runs 1 to 7 from Sunday, so minus one gives 0 for Sunday to 6 for
 		' Saturday.
 		jdate = CStr(DatePart(DateInterval.Weekday, NowValue) - 1)
-		timevar = Format(NowValue, "HH")
-		' "mm" is minutes, not month, so this variable holds the minute.
-		day = Format(NowValue, "mm")
+		hourvar = Format(NowValue, "HH")
+		minutevar = Format(NowValue, "mm")
 		month = Format(NowValue, "MM")
 		dayofmonth = Format(NowValue, "dd")
 		yearvar = Year(Now)
@@ -224,7 +223,7 @@ Partial Public Class Form1
 
 		' Fields after "A" are weekday (1 digit), month (2), day (2), year (4), hour (2), minute
 		' (2), then "000".
-		Stringtosend = STX & "A" & jdate & month & dayofmonth & yearvar & timevar & day & "000"
+		Stringtosend = STX & "A" & jdate & month & dayofmonth & yearvar & hourvar & minutevar & "000"
 		SendDataString(Stringtosend)
 	End Sub
 

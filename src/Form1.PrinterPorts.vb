@@ -76,11 +76,10 @@ Partial Public Class Form1
         send_string = STX & "K}Q"
 
         Title = "Quick Calibration"
-        response = MsgBox("This will allow you to calibrate " & vbCr & vbLf & _
-                "the printer to properly detect your " & vbCr & vbLf & _
+        response = MsgBox("This will allow you to calibrate " & vbCrLf & _
+                "the printer to properly detect your " & vbCrLf & _
                 "media for proper print alignment.", Style, Title)
-        ' 1 is the value MsgBox returns for OK.
-        If response = 1 Then
+        If response = MsgBoxResult.Ok Then
 
             Call Threading.Thread.Sleep(100)
             Me.Cursor = Cursors.WaitCursor
@@ -188,17 +187,17 @@ Partial Public Class Form1
         Dim lvi As ListViewItem
         Dim printerDlg As New PrintDialog()
         Dim response As String
-        Dim thisDefault As String
+        Dim thisDriver As String
         Dim itemIndex As Integer
         Dim thisSelected As ListView.SelectedListViewItemCollection = PrinterListview.SelectedItems
         For Each lvi In thisSelected
             response = lvi.SubItems(0).Text
             itemIndex = lvi.SubItems.Count
             If (itemIndex > 1) Then
-                thisDefault = lvi.SubItems(1).Text   ' PrinterDriver actually
+                thisDriver = lvi.SubItems(1).Text
             End If
         Next lvi
-        Return thisDefault
+        Return thisDriver
 
     End Function
     Private Sub MenuItem12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem12.Click
@@ -215,7 +214,7 @@ Partial Public Class Form1
         Dim TotalControls As Integer
         Dim InstPrinterIdx As Integer
         Dim thisPort As String
-        Dim Nullvalue As Boolean = False
+        Dim FreePortFound As Boolean = False
         Dim Idx As Integer
         Dim IpAddress As String
         Dim lvi As ListViewItem
@@ -223,7 +222,7 @@ Partial Public Class Form1
         ' Room for at most 101 installed printer names.
         Dim InstPrinterTotal(100) As String
         Dim TotalElements As Integer
-        Dim Ismirovan As Boolean = True
+        Dim NoMirovanDriver As Boolean = True
         Dim thisPrinter As String 'get this from listview click
         ' Serial ports fill this first, then parallel ports, 61 slots in total. Because of that
         ' order, a serial port's index here matches its index in SerialPortsList.
@@ -232,15 +231,15 @@ Partial Public Class Form1
         Dim TotalParallelPorts As Integer
         Dim Pnumber As Integer
         Dim TotalHWports As Integer
-        Dim thisDefault As String = ""
+        Dim thisDriver As String = ""
         Dim printSpool As String
         Dim column_count As Integer
 
         TotalHWports = HWPorts.GetLength(0)
         For Idx = 0 To TotalHWports - 1
             If HWPorts(Idx).InUse = False Then
-                ' Nullvalue ends up True if at least one HWPorts entry is not in use.
-                Nullvalue = True
+                ' FreePortFound ends up True if at least one HWPorts entry is not in use.
+                FreePortFound = True
             End If
         Next Idx
         TotalSerialPorts = SerialPortsList.GetLength(0)
@@ -261,8 +260,8 @@ Partial Public Class Form1
         For Idx = 0 To TotalElements - 1
             InstPrinterTotal(Idx) = InstalledPrinterList(Idx).InstalledPrinterName
             If InstalledPrinterList(Idx).IsMirovan = True Then
-                ' Ismirovan stays True only when no installed printer has IsMirovan set.
-                Ismirovan = False
+                ' NoMirovanDriver stays True only when no installed printer has IsMirovan set.
+                NoMirovanDriver = False
             End If
         Next
         ' Same order as InstalledPrinterList, so an index found here also indexes that list.
@@ -286,13 +285,13 @@ Partial Public Class Form1
             End If
             column_count = lvi.SubItems.Count
             If (column_count > 1) Then
-                thisDefault = lvi.SubItems(1).Text   ' PrinterDriver actually
-                SelectedPrinterDriver = thisDefault
+                thisDriver = lvi.SubItems(1).Text
+                SelectedPrinterDriver = thisDriver
                 SelectedPrinterPort = thisPrinter & ", Port"
             End If
         Next lvi
         ' No IsMirovan printer and every hardware port in use: lock the tabs and stop.
-        If Ismirovan = True And Nullvalue = False Then
+        If NoMirovanDriver = True And FreePortFound = False Then
             MsgBox("There are no free ports and no Mirovan-ZallaDex printer drivers installed." & vbCrLf & _
               "This application requires a free port or a Mirovan-ZallaDex printer driver.", vbCritical, "Printer/Port Error")
             StatusBar1.Panels(1).Text = ""
@@ -320,7 +319,7 @@ Partial Public Class Form1
             Exit Sub
         End If
         ' The second column text is looked up among installed printer names.
-        PortIndex = Array.IndexOf(InstPrinterTotal, thisDefault)
+        PortIndex = Array.IndexOf(InstPrinterTotal, thisDriver)
         If PortIndex <> -1 Then
             If InstalledPrinterList(PortIndex).IsMirovan = False Then
                 MsgBox("This is not a Mirovan-ZallaDex Printer. Please re-select" & vbCrLf & _
@@ -330,7 +329,7 @@ Partial Public Class Form1
                 StatusBar1.Panels(1).Text = PrinterListview.Items(0).Text
                 thisPort = PrinterListview.Items(0).Text
                 thisPrinter = thisPort
-                thisDefault = ""
+                thisDriver = ""
                 SelectedPrinterDriver = ""
             Else
                 IpAddress = InstalledPrinterList(PortIndex).IPaddress
@@ -341,10 +340,10 @@ Partial Public Class Form1
         PortIndex = Array.IndexOf(TotalPorts, thisPrinter)
         If PrinterListview.Items.Count > 0 Then
             ' Neither a known port nor a driver matched, so the first row is used as the default.
-            If PortIndex = -1 And thisDefault = "" Then
+            If PortIndex = -1 And thisDriver = "" Then
                 PrinterListview.Items(0).Selected = True
                 If PrinterListview.Items(0).SubItems.Count > 1 Then
-                    thisDefault = PrinterListview.Items(0).SubItems(1).Text
+                    thisDriver = PrinterListview.Items(0).SubItems(1).Text
                 Else
                     thisPrinter = PrinterListview.Items(0).Text
                     PortIndex = Array.IndexOf(TotalPorts, thisPrinter)
@@ -352,7 +351,7 @@ Partial Public Class Form1
             End If
         End If
         ' Driver path: the port settings do not apply, so their controls are hidden.
-        If thisDefault <> "" Then
+        If thisDriver <> "" Then
             HostSelectedPort.Visible = False
             HostSerialPortBaudRate.Visible = False
             HostSerialPortDataBits.Visible = False
@@ -361,7 +360,7 @@ Partial Public Class Form1
             Label3.Visible = False
             Label4.Visible = False
             HostControlCodes.Visible = False
-            SelectedPrinterDriver = thisDefault
+            SelectedPrinterDriver = thisDriver
             If Len(IpAddress) > 0 Then
                 StatusBar1.Panels(1).Text = SelectedPrinterDriver & ", " & IpAddress & ", " & Pnumber
 

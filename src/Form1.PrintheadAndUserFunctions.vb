@@ -106,22 +106,22 @@ Partial Public Class Form1
     End Sub
     Private Sub ShowEngDataForm()
         Dim ChildPrintheadData As printhead = New printhead
-        Dim RangeArray As Array
-        RangeArray = Me.OwnedForms
-        Dim RangeInUse As Short = RangeArray.Length
+        Dim OwnedFormsBefore As Array
+        OwnedFormsBefore = Me.OwnedForms
+        Dim OwnedFormCount As Short = OwnedFormsBefore.Length
         ' Only the first owned form is closed, so an earlier report window is replaced instead of
         ' stacking.
-        If RangeInUse > 0 Then Me.OwnedForms(0).Close()
+        If OwnedFormCount > 0 Then Me.OwnedForms(0).Close()
         Me.AddOwnedForm(ChildPrintheadData) 'add form
         ChildPrintheadData.Show()
     End Sub
     Private Sub ShowPrintheadData()
         Dim ChildPrintheadData As LimitedPHData = New LimitedPHData
         Dim Temp(36) As String
-        Dim RangeArray As Array
+        Dim OwnedFormsBefore As Array
         ' This snapshot of owned forms is taken before the query, and it is used later to close an
         ' earlier report window.
-        RangeArray = Me.OwnedForms
+        OwnedFormsBefore = Me.OwnedForms
         Dim query_string As String = STX & "KcQQP" & ";" & DMXCR ' query printhead selftest
         ReadError = False
         If SelectedPrinterDriver <> "" Then
@@ -205,8 +205,8 @@ Partial Public Class Form1
             End If
         End If 'end hardware ports
         If Not (ReadError) Then
-            Dim RangeInUse As Short = RangeArray.Length
-            If RangeInUse > 0 Then Me.OwnedForms(0).Close()
+            Dim OwnedFormCount As Short = OwnedFormsBefore.Length
+            If OwnedFormCount > 0 Then Me.OwnedForms(0).Close()
             Me.AddOwnedForm(ChildPrintheadData) 'add form
             ' Split replaces the array, so the size declared for Temp has no effect. A reply with
             ' fewer than ten semicolon-separated fields is padded, so the fields it lacks show empty.
@@ -230,9 +230,9 @@ Partial Public Class Form1
     Private Sub EngPrintheadData()
         Dim ChildPrintheadData As printhead = New printhead
         Dim Temp(36) As String
-        Dim RangeArray As Array
+        Dim OwnedFormsBefore As Array
         Dim query_string As String = STX & "KcQQp*" & ";" & DMXCR ' query printhead selftest (engreport)
-        RangeArray = Me.OwnedForms
+        OwnedFormsBefore = Me.OwnedForms
         Me.AddOwnedForm(ChildPrintheadData) 'add form
         If SelectedPrinterDriver <> "" Then
             Try
@@ -324,8 +324,8 @@ Partial Public Class Form1
             End If
         End If 'end hardware ports
         If Not (ReadError) Then
-            Dim RangeInUse As Short = RangeArray.Length
-            If RangeInUse > 0 Then Me.OwnedForms(0).Close()
+            Dim OwnedFormCount As Short = OwnedFormsBefore.Length
+            If OwnedFormCount > 0 Then Me.OwnedForms(0).Close()
             Me.AddOwnedForm(ChildPrintheadData) 'add form
             ' The raw reply is kept in PHInfo before it is split, so the unparsed text stays
             ' available after the form is filled.
@@ -489,10 +489,10 @@ Partial Public Class Form1
     End Sub
     Private Sub QueryPrinterDriver(ByVal Query_Command As String, ByVal response_delay As Integer)
         Dim PrinterOpened As Boolean
-        Dim lngBytesWritten As Integer
+        Dim BytesToWrite As Integer
         ' StringToHGlobalAnsi writes one byte per character in a single-byte code page, so the
         ' character count is used as the byte count to send.
-        lngBytesWritten = Query_Command.Length
+        BytesToWrite = Query_Command.Length
         Dim pUnmanagedBytes As IntPtr
         pUnmanagedBytes = Marshal.StringToHGlobalAnsi(Query_Command) 'convert string to ANSI bytes in unmanaged memory
 
@@ -501,7 +501,7 @@ Partial Public Class Form1
             ' This read happens before the write, so any bytes left from an earlier exchange are
             ' discarded and not mistaken for this reply.
             PtrResponseString = ReadStringFromPrinter() 'read any extraneous characters waiting from buffer
-            RawPrinterHelper.Write_Printer(pUnmanagedBytes, lngBytesWritten) 'write to printer here, pass pointer to data
+            RawPrinterHelper.Write_Printer(pUnmanagedBytes, BytesToWrite) 'write to printer here, pass pointer to data
         End If
         ' This blocks the UI thread for the whole delay, for example 1.5 seconds for the 1500 ms
         ' printhead query.

@@ -148,7 +148,7 @@ Partial Public Class Form1
     ''' PtrResponseString, which is cleared before sending and read afterwards.
     ''' </summary>
     Private Sub cmdRefreshModuleData(ByRef QueryString As String)
-        Dim Temp As String
+        Dim ModuleTypeName As String
         Me.PrintLabel.Enabled = False
         Me.DeleteFile.Enabled = False
 
@@ -170,28 +170,28 @@ Partial Public Class Form1
 
         If QueryString = "WL" Or QueryString = "WeL" Then 'query labels
             FileType = "L"
-            Temp = "Labels"
+            ModuleTypeName = "Labels"
         ElseIf QueryString = "WsF" Or QueryString = "WseF" Or QueryString = "WF" Then 'Query fonts
             FileType = "F"
-            Temp = "Fonts"
+            ModuleTypeName = "Fonts"
 
         ElseIf QueryString = "WG" Or QueryString = "WeG" Then 'query graphics
             FileType = "G"
-            Temp = "Graphics"
+            ModuleTypeName = "Graphics"
         ElseIf QueryString = "WX" Or QueryString = "WeX" Then 'Query Language module (Motorola)
             FileType = "X"
-            Temp = "Language"
+            ModuleTypeName = "Language"
         ElseIf QueryString = "WC" Or QueryString = "WeC" Then 'query Configuration data
             FileType = "C"
-            Temp = "Configuration"
+            ModuleTypeName = "Configuration"
         ElseIf QueryString = "WM" Or QueryString = "WeM" Then 'Query Misc data
             FileType = "M"
-            Temp = "Miscellaneous"
+            ModuleTypeName = "Miscellaneous"
         ElseIf QueryString = "WeN" Then 'check to see if custom firmware is active
 
             ' Lowercase "p", unlike the other file types.
             FileType = "p"
-            Temp = "Plugin"
+            ModuleTypeName = "Plugin"
         End If
 
         ' QueryString is ByRef, so adding STX writes back to a caller's variable; the literals
@@ -236,7 +236,7 @@ Partial Public Class Form1
             ElseIf Mid(HostSelectedPort.Text, 1, 3) = "COM" Then
 
                 Try
-                    StatusBar1.Panels(0).Text = "Getting " & Temp & " module data from serial port"
+                    StatusBar1.Panels(0).Text = "Getting " & ModuleTypeName & " module data from serial port"
                     ' Timeouts differ by path: 1500 for the driver, 3000 for serial, 5000 for
                     ' parallel.
                     QueryPrinterS(QueryString, 3000)
@@ -244,7 +244,7 @@ Partial Public Class Form1
                         ParseModuleData(PtrResponseString)
                     Else
 
-                        MsgBox("Error getting " & Temp & " module data. Check serial connection and try again.", MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, SOLDANEXMsgBoxTitle)
+                        MsgBox("Error getting " & ModuleTypeName & " module data. Check serial connection and try again.", MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, SOLDANEXMsgBoxTitle)
                         ReadError = True
                         StatusBar1.Panels(0).Text = ""
 
@@ -252,7 +252,7 @@ Partial Public Class Form1
                 Catch ex As Exception
                     ' The serial path shows the raw exception first, then a second message box.
                     MsgBox(ex.Message & " " & ex.ToString)
-                    MsgBox("Error querying printer for" & Temp & " module data" & vbCrLf & "Check connection and retry ", MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, SOLDANEXMsgBoxTitle)
+                    MsgBox("Error querying printer for" & ModuleTypeName & " module data" & vbCrLf & "Check connection and retry ", MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, SOLDANEXMsgBoxTitle)
                     ReadError = True
                     StatusBar1.Panels(0).Text = ""
                 End Try
@@ -260,7 +260,7 @@ Partial Public Class Form1
             ElseIf Mid(HostSelectedPort.Text, 1, 3) = "LPT" Then
 
                 Try
-                    StatusBar1.Panels(0).Text = "Getting " & Temp & " module data from parallel port"
+                    StatusBar1.Panels(0).Text = "Getting " & ModuleTypeName & " module data from parallel port"
                     QueryPrinter(QueryString, 5000) 'Use modified to read response from LPTx port as callback function
                     If PtrResponseString <> "" Then
                         ' The added CR makes the reply end in CR, so its final line is still read
@@ -270,13 +270,13 @@ Partial Public Class Form1
 
                     Else
 
-                        MsgBox("Error getting " & Temp & "  module data information. Check parallel connection printer port configuration and try again.", MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, SOLDANEXMsgBoxTitle)
+                        MsgBox("Error getting " & ModuleTypeName & "  module data information. Check parallel connection printer port configuration and try again.", MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, SOLDANEXMsgBoxTitle)
                         ReadError = True
                         StatusBar1.Panels(0).Text = ""
 
                     End If
                 Catch ex As Exception
-                    MsgBox("Error querying printer for " & Temp & "  module data" & vbCrLf & "Check connection and retry", MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, SOLDANEXMsgBoxTitle)
+                    MsgBox("Error querying printer for " & ModuleTypeName & "  module data" & vbCrLf & "Check connection and retry", MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, SOLDANEXMsgBoxTitle)
                     ReadError = True
                     StatusBar1.Panels(0).Text = ""
                 End Try
@@ -383,7 +383,7 @@ Partial Public Class Form1
 
     End Sub
     Private Sub ParseModuleData_exp(ByVal Instring As String) ' New version V1.0.2106.18373
-        Dim LabelsPerRoll As String
+        Dim AvailableBytes As String
         Dim cntr As Short
         Dim lngWidth As Integer
         Dim lngLoc As Integer
@@ -475,17 +475,17 @@ Partial Public Class Form1
                 ElseIf Mid(Instructions(idx), 1, 9) = "AVAILABLE" Then
                     ' Text from the 18th character on must convert with CLng, or the exception
                     ' ends parsing of the whole reply. Modules reporting 0 get no label.
-                    LabelsPerRoll = Mid(Instructions(idx), 18)
-                    If Not (CLng(LabelsPerRoll) = 0) Then
-                        FontListLabel(CInt(fstextcount)) = New Label
-                        FontListLabel(CInt(fstextcount)).Name = "Module" & ModNum
-                        FontListLabel(CInt(fstextcount)).BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-                        FontListLabel(CInt(fstextcount)).Location = New Point(ListViewRight, ListViewY1)
-                        FontListLabel(CInt(fstextcount)).Size = New System.Drawing.Size(CInt(labelwidth), CInt(labelheight))
-                        FontListLabel(CInt(fstextcount)).Font = New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Regular)
-                        FontListLabel(CInt(fstextcount)).BackColor = System.Drawing.Color.White
-                        FontListLabel(CInt(fstextcount)).Text = "Module " & ModNum & " = " & LabelsPerRoll 'list the module information (label or graphics)
-                        Me.ModulesTab.Controls.Add(FontListLabel(CInt(fstextcount)))
+                    AvailableBytes = Mid(Instructions(idx), 18)
+                    If Not (CLng(AvailableBytes) = 0) Then
+                        FontListLabel(fstextcount) = New Label
+                        FontListLabel(fstextcount).Name = "Module" & ModNum
+                        FontListLabel(fstextcount).BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+                        FontListLabel(fstextcount).Location = New Point(ListViewRight, ListViewY1)
+                        FontListLabel(fstextcount).Size = New System.Drawing.Size(labelwidth, labelheight)
+                        FontListLabel(fstextcount).Font = New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Regular)
+                        FontListLabel(fstextcount).BackColor = System.Drawing.Color.White
+                        FontListLabel(fstextcount).Text = "Module " & ModNum & " = " & AvailableBytes 'list the module information (label or graphics)
+                        Me.ModulesTab.Controls.Add(FontListLabel(fstextcount))
 
                         fstextcount = fstextcount + 1 'increment the counter
                         ' Each module label sits 40 pixels below the previous one.

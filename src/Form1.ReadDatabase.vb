@@ -70,7 +70,7 @@ Partial Public Class Form1
         Dim SQLRanges As String
         Dim ReadTextFrom As Integer
         Dim Index As Integer
-        Dim Counter As Integer
+        Dim removedCount As Integer
         Dim i As Integer
         Dim myConnection As New OleDbConnection()
         myConnection.ConnectionString = ConfiguratorString
@@ -144,7 +144,7 @@ Partial Public Class Form1
                         ArrayDeleteElement(Selections, Index)
                         ArrayDeleteElement(SelectionsKey, Index)
                         ArrayDeleteElement(CommandValue, Index)
-                        Counter = Counter + 1
+                        removedCount = removedCount + 1
                     End If
                     i = i + 1
                 Loop While i < selections_count
@@ -155,11 +155,11 @@ Partial Public Class Form1
                         ArrayDeleteElement(Selections, Index)
                         ArrayDeleteElement(SelectionsKey, Index)
                         ArrayDeleteElement(CommandValue, Index)
-                        Counter = Counter + 1
+                        removedCount = removedCount + 1
                     End If
                     i = i + 1
                 Loop While i < selections_count
-                selections_count = selections_count - Counter
+                selections_count = selections_count - removedCount
             ElseIf Mid(PrinterModel, ReadTextFrom, 1) = "4" Then
                 ' This controls setting DPI value for Thermal Transfer printers
                 Do
@@ -168,7 +168,7 @@ Partial Public Class Form1
                         ArrayDeleteElement(Selections, Index)
                         ArrayDeleteElement(SelectionsKey, Index)
                         ArrayDeleteElement(CommandValue, Index)
-                        Counter = Counter + 1
+                        removedCount = removedCount + 1
                     End If
                     i = i + 1
                 Loop While i < selections_count
@@ -179,11 +179,11 @@ Partial Public Class Form1
                         ArrayDeleteElement(Selections, Index)
                         ArrayDeleteElement(SelectionsKey, Index)
                         ArrayDeleteElement(CommandValue, Index)
-                        Counter = Counter + 1
+                        removedCount = removedCount + 1
                     End If
                     i = i + 1
                 Loop While i < selections_count
-                selections_count = selections_count - Counter
+                selections_count = selections_count - removedCount
             ElseIf Mid(PrinterModel, ReadTextFrom, 1) = "6" Then
                 ' This controls setting DPI value for Direct Thermal printers
                 Do
@@ -192,11 +192,11 @@ Partial Public Class Form1
                         ArrayDeleteElement(Selections, Index)
                         ArrayDeleteElement(SelectionsKey, Index)
                         ArrayDeleteElement(CommandValue, Index)
-                        Counter = Counter + 1
+                        removedCount = removedCount + 1
                     End If
                     i = i + 1
                 Loop While i < selections_count
-                selections_count = selections_count - Counter
+                selections_count = selections_count - removedCount
                 ReDim Preserve Selections(selections_count - 1)
                 ReDim Preserve SelectionsKey(selections_count - 1)
                 ReDim Preserve CommandValue(selections_count - 1)

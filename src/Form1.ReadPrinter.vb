@@ -19,7 +19,7 @@ Partial Public Class Form1
         Dim ConfigQueryString As String
         Dim WConfigQueryString As String
         Dim WConfigQueryStringnoKC As String
-        Dim CutWait As Int32
+        Dim configQueryWait As Int32
         ConfigLabelQueryString = STX & "KC" & DMXCR
         ConfigQueryString = STX & "KcQQQ;" & DMXCR
         WConfigQueryString = STX & "WX" & DMXCR
@@ -65,7 +65,7 @@ Partial Public Class Form1
                         Exit Sub
                     End If
                 Else
-                    MsgBox("Error communicating with printer." & vbCrLf & "Check printer driver advanced settings " & Chr(34) & "Print directly to printer" & Chr(34) & " is checked and try again.", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, SOLDANEXMsgBoxTitle)
+                    MsgBox("Error communicating with printer." & vbCrLf & "Check printer driver advanced settings " & ControlChars.Quote & "Print directly to printer" & ControlChars.Quote & " is checked and try again.", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, SOLDANEXMsgBoxTitle)
                     ReadError = True
                     Cursor = Cursors.Arrow
                     progress.Hide()
@@ -325,7 +325,7 @@ Partial Public Class Form1
                 End Select
                 StatusBar1.Panels(0).Text = "Completed Querying using printer driver"
             Else
-                MsgBox("Error communicating with printer." & vbCrLf & "Check printer driver advanced settings " & Chr(34) & "Print directly to printer" & Chr(34) & " is checked and try again.", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, SOLDANEXMsgBoxTitle)
+                MsgBox("Error communicating with printer." & vbCrLf & "Check printer driver advanced settings " & ControlChars.Quote & "Print directly to printer" & ControlChars.Quote & " is checked and try again.", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, SOLDANEXMsgBoxTitle)
                 ReadError = True
                 Cursor = Cursors.Arrow
                 progress.Hide()
@@ -336,8 +336,8 @@ Partial Public Class Form1
                 StatusBar1.Panels(0).Text = "Getting Configuration data from serial port"
                 ' Printers with wireless get 6800 ms instead of 4000 ms to answer the
                 ' configuration query.
-                If WirelessDetected Then CutWait = 6800 Else CutWait = 4000
-                QueryPrinterS(ConfigQueryString, CutWait)
+                If WirelessDetected Then configQueryWait = 6800 Else configQueryWait = 4000
+                QueryPrinterS(ConfigQueryString, configQueryWait)
                 If PtrResponseString <> "" Then
                     ParseConfigQueryRegExp(PtrResponseString)
                     StatusBar1.Panels(0).Text = "Completed Querying printer on serial port"
@@ -360,8 +360,8 @@ Partial Public Class Form1
                 FlushParallelBuffer()
                 PtrResponseString = ""
                 StatusBar1.Panels(0).Text = "Getting Configuration data from parallel port"
-                If WirelessDetected Then CutWait = 6800 Else CutWait = 4000
-                QueryPrinter(ConfigQueryString, CutWait)
+                If WirelessDetected Then configQueryWait = 6800 Else configQueryWait = 4000
+                QueryPrinter(ConfigQueryString, configQueryWait)
                 If PtrResponseString <> "" Then
                     ParseConfigQueryRegExp(PtrResponseString)
                     StatusBar1.Panels(0).Text = "Completed Querying printer on parallel port"

@@ -425,9 +425,7 @@ Partial Public Class Form1
                 ' set control codes - 0 = classic control codes set
                 SelectControlCodes(controlcodesindex)
                 retval = MsgBox("Do you want to save the configuration just sent?", MsgBoxStyle.YesNo, "Save Configuration")
-                ' MsgBox returns MsgBoxResult, whose Yes value is 6, the same as DialogResult.Yes,
-                ' so this comparison holds.
-                If retval = DialogResult.Yes Then
+                If retval = MsgBoxResult.Yes Then
                     SaveCurrentConfig()
                 End If
 

@@ -392,7 +392,7 @@ Partial Public Class Form1
         ' @K}M<CR> sets calmode for float calibration used only when unknown printer type or float position
 
         Dim N_PrdStr(2) As String
-        Dim Respstringindex As Integer
+        Dim answer As Integer
         Dim Respstring, PrtCmd, PrtStr, EscStr As String
         Dim CTimeOut As Integer
         PrtCmd = STX & "K}M"
@@ -405,13 +405,13 @@ Partial Public Class Form1
         CTimeOut = 9000
         Dim style As MsgBoxStyle
         style = MsgBoxStyle.OKCancel
-        Respstringindex = MsgBox("This will allow you to calibrate " & vbCrLf & _
+        answer = MsgBox("This will allow you to calibrate " & vbCrLf & _
          "the printer to properly detect your " & vbCrLf & _
          "media for proper print alignment.", style, "Media Calibration Wizard")
         ' Cancel at this first prompt sends nothing, because the printer has not been put into
         ' calibration mode yet. Every later Cancel or empty reply sends ESC so the printer leaves
         ' calibration mode before the wizard stops.
-        If Respstringindex = vbOK Then
+        If answer = vbOK Then
             Thread.Sleep(100)
             Respstring = Interogate_Printer(PrtCmd, 800)
             If Respstring <> "" Then
@@ -438,9 +438,9 @@ Partial Public Class Form1
 
             ' Only OK continues. Any other button ends the wizard through the Cancel branch
             ' further down, which sends ESC.
-            Respstringindex = MsgBox(N_PrdStr(0) & vbCrLf & "OK to continue, Cancel to Abort", style, _
+            answer = MsgBox(N_PrdStr(0) & vbCrLf & "OK to continue, Cancel to Abort", style, _
              "Media Calibration Wizard")
-            If Respstringindex = vbOK Then
+            If answer = vbOK Then
                 Me.Cursor = Cursors.WaitCursor
                 Respstring = Interogate_Printer(PrtStr, CTimeOut)
                 Me.Cursor = Cursors.Arrow
@@ -458,9 +458,9 @@ Partial Public Class Form1
                     Exit Sub
                 End If
 
-                Respstringindex = MsgBox(N_PrdStr(0) & vbCrLf & "OK to continue, Cancel to Abort", style, _
+                answer = MsgBox(N_PrdStr(0) & vbCrLf & "OK to continue, Cancel to Abort", style, _
                  "Media Calibration Wizard")
-                If Respstringindex = vbOK Then
+                If answer = vbOK Then
                     Me.Cursor = Cursors.WaitCursor
                     Respstring = Interogate_Printer(PrtStr, CTimeOut)
                     Me.Cursor = Cursors.Arrow
@@ -483,9 +483,9 @@ Partial Public Class Form1
                         Exit Sub
                     End If
 
-                    Respstringindex = MsgBox(N_PrdStr(0) & vbCrLf & "OK to continue, Cancel to Abort", style, _
+                    answer = MsgBox(N_PrdStr(0) & vbCrLf & "OK to continue, Cancel to Abort", style, _
                      "Media Calibration Wizard")
-                    If Respstringindex = vbOK Then
+                    If answer = vbOK Then
                         Me.Cursor = Cursors.WaitCursor
                         Respstring = Interogate_Printer(PrtStr, CTimeOut)
                         Me.Cursor = Cursors.Arrow
@@ -501,11 +501,11 @@ Partial Public Class Form1
                         ' "PASSED ..." matches. A reply that starts with neither word is still
                         ' reported as a completed calibration.
                         If Mid(Respstring, 1, 6) = "PASSED" Then
-                            Respstringindex = MsgBox(Respstring, MsgBoxStyle.ApplicationModal, " Media Calibration Wizard")
+                            answer = MsgBox(Respstring, MsgBoxStyle.ApplicationModal, " Media Calibration Wizard")
                         ElseIf Mid(Respstring, 1, 6) = "FAILED" Then
-                            Respstringindex = MsgBox(Respstring, MsgBoxStyle.Critical, " Media Calibration Wizard")
+                            answer = MsgBox(Respstring, MsgBoxStyle.Critical, " Media Calibration Wizard")
                         Else
-                            Respstringindex = MsgBox("Calibration complete", MsgBoxStyle.ApplicationModal, " Media Calibration Wizard")
+                            answer = MsgBox("Calibration complete", MsgBoxStyle.ApplicationModal, " Media Calibration Wizard")
                         End If
 
                     Else
