@@ -594,9 +594,6 @@ Partial Public Class Form1
     ''' The reply is left in PtrResponseString; the function returns no value.
     ''' </summary>
     Private Function QueryPrinter(ByVal Query_Command As String, ByVal response_delay As Integer)
-        Const GENERIC_READ As Int32 = &H80000000
-        Const GENERIC_WRITE As Int32 = &H40000000
-        Const OPEN_EXISTING As Int32 = 3
         Dim sa As SECURITY_ATTRIBUTES
 
         ' Clears PtrResponseString and drains stale bytes, so the reply read below belongs to this
@@ -676,8 +673,6 @@ Partial Public Class Form1
     End Function
 
     Private Sub FlushParallelBuffer()
-        Const GENERIC_READ As Int32 = &H80000000
-        Const OPEN_EXISTING As Int32 = 3
         Dim sa As SECURITY_ATTRIBUTES
 
         PtrResponseString = ""
